@@ -1,0 +1,12 @@
+Option Strict Off
+Imports System.ComponentModel
+Imports AxVidConfWrapLib
+
+Partial Public Class frmMain
+    Inherits System.Windows.Forms.Form
+
+#Region " Windows Form Designer generated code "
+
+#End Region
+
+End Class
