@@ -204,7 +204,7 @@ Partial Public Class frmConfig
     ''' gives [C, B, A]. Setting SelectedIndex to 0 raises this handler again, and the "&gt; 0" test
     ''' ignores that call.
     ''' </summary>
-    Private Sub comboLastDirs_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub comboLastDirs_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles comboLastDirs.SelectedIndexChanged
         Dim loopC As Integer
         Dim oldItem As String
         If comboLastDirs.SelectedIndex > 0 Then
@@ -420,17 +420,17 @@ Partial Public Class frmConfig
     End Sub
 
     'NE PAS SUPPRIMER
-    Private Sub tbrBandwidthReceive_ValueChanged(ByVal sender As Object, ByVal value As System.Decimal)
+    Private Sub tbrBandwidthReceive_ValueChanged(ByVal sender As Object, ByVal value As System.Decimal) Handles tbrBandwidthReceive.ValueChanged
         ' The label mirrors the trackbar because Apply reads the label, not the trackbar.
         lblBandwidthReceive.Text = CStr(tbrBandwidthReceive.Value)
         lblBandwidthReceive.Refresh()
     End Sub
-    Private Sub tbrBandwidthTransmit_ValueChanged(ByVal sender As Object, ByVal value As System.Decimal)
+    Private Sub tbrBandwidthTransmit_ValueChanged(ByVal sender As Object, ByVal value As System.Decimal) Handles tbrBandwidthTransmit.ValueChanged
         lblBandwidthTransmit.Text = CStr(tbrBandwidthTransmit.Value)
         lblBandwidthTransmit.Refresh()
     End Sub
 
-    Private Sub btnSetBWMini_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub btnSetBWMini_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles btnSetBWMini.Click
         SetBW(27, 27)
     End Sub
 
@@ -448,32 +448,32 @@ Partial Public Class frmConfig
         frmMain.DefInstance.AxMasterVidConf.BandwidthTransmit = BWTransmit
     End Sub
 
-    Private Sub btnSetBW3G_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub btnSetBW3G_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles btnSetBW3G.Click
         SetBW(60, 30)
     End Sub
 
-    Private Sub btnSetBWADSL_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub btnSetBWADSL_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles btnSetBWADSL.Click
         SetBW(150, 75)
     End Sub
 
-    Private Sub btnSetBWMax_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub btnSetBWMax_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles btnSetBWMax.Click
         SetBW(500, 500)
     End Sub
 
-    Private Sub btnSetBWSDSL_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub btnSetBWSDSL_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles btnSetBWSDSL.Click
         SetBW(150, 150)
     End Sub
 
-    Private Sub btnSetBWSDSLplus_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub btnSetBWSDSLplus_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles btnSetBWSDSLplus.Click
         SetBW(300, 300)
     End Sub
 
-    Private Sub tbrVolumePlay_ValueChanged1(ByVal sender As Object, ByVal value As System.Decimal)
+    Private Sub tbrVolumePlay_ValueChanged1(ByVal sender As Object, ByVal value As System.Decimal) Handles tbrVolumePlay.ValueChanged
         ' The stored record volume is kept while only play changes.
         SetAudioVolume(tbrVolumePlay.Value, frmMain.DefInstance.cfgVolumeRecord) : UpdateAudioTrackbars()
     End Sub
 
-    Private Sub tbrVolumeRecord_ValueChanged1(ByVal sender As Object, ByVal value As System.Decimal)
+    Private Sub tbrVolumeRecord_ValueChanged1(ByVal sender As Object, ByVal value As System.Decimal) Handles tbrVolumeRecord.ValueChanged
         SetAudioVolume(frmMain.DefInstance.cfgVolumePlay, tbrVolumeRecord.Value) : UpdateAudioTrackbars()
     End Sub
 

@@ -10,11 +10,6 @@ Partial Public Class frmMain
 
 #Region "Propriétés publiques"
 
-    ''' <summary>
-    ''' Single-bit values, 64 and 512.
-    ''' </summary>
-    Public Const VidConfState_DialingOut As Integer = &H40
-    Public Const VidConfState_InConference As Integer = &H200
 
 #End Region
 

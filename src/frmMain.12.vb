@@ -24,8 +24,6 @@ Partial Public Class frmMain
 
 
 #Region "New stuff"
-    Public Const VidConfState_DialingOut As Integer = 64                        ' used during connection to phone number
-    Public Const VidConfState_InConference As Integer = 512                     ' Conference is established
 
     'Video states
 

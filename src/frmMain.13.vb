@@ -5,7 +5,6 @@ Partial Public Class frmMain
 
     'Declaration de la class de tooltips
 
-    Public Const VidConfState_InConference As Integer = &H200 ' indicates member of a multiparty conference
     'Declare variable for state of VidConf
 
     Public cfgVidsoftEscURL As String

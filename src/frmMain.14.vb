@@ -14,7 +14,6 @@ Partial Public Class frmMain
     'LANGAGES
 
     ' videoconf
-    Public Const VidConfState_InConference = 512
 
 
 #Region " Windows Form Designer generated code "
@@ -407,7 +406,7 @@ Partial Public Class frmMain
         ' Nothing to do here
     End Sub
 
-    Private Sub appSharing_ControlRequested(ByVal member As VidConfWrapLib.member)
+    Private Sub appSharing_ControlRequested(ByVal member As VidConfWrapLib.member) Handles appSharingIF.ControlRequested
         Dim res As VidConfWrapLib.vcwReturnCodeEnum
         Dim LogString As String = "[PRESENTandSHARE] appSharing_ControlRequested userid=" & member.UserId & ", displayName=" & member.DisplayName
         AddLog(LogString)
@@ -465,7 +464,7 @@ Partial Public Class frmMain
     Private Sub AxMasterVidConf_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles AxMasterVidConf.LostFocus
     End Sub
 
-    Private Sub appSharingIF_ASStateChanged(ByVal State As VidConfWrapLib.tagEASState)
+    Private Sub appSharingIF_ASStateChanged(ByVal State As VidConfWrapLib.tagEASState) Handles appSharingIF.ASStateChanged
         ' Mise a jour des indicateurs dans la IHM Historique de la prise en main
         ' a distance dès que le partage d'application est activé ou désactivé par
         ' l'un des membres de la conférence.

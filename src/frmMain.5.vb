@@ -359,7 +359,7 @@ Private Sub frmMain_Resize(ByVal sender As Object, ByVal e As System.EventArgs) 
 
 End Sub
 
-Private Sub comboCallId_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+Private Sub comboCallId_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles comboCallId.KeyUp
 
     'Permet de composer le numéro directement par la touche enter.
     If e.KeyCode = System.Windows.Forms.Keys.Return Then

@@ -359,7 +359,7 @@ Partial Public Class frmMain
     Private Sub btnExploreDirectory_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnExploreDirectory.Click
 
         ' Call Explorer for CurMediaDir
-        Process.Start("Explorer.exe", CurMediaDir)
+        Process.Start("Explorer.exe", CurMediaDir.TrimEnd("\"c))
 
     End Sub
 
@@ -911,7 +911,7 @@ Partial Public Class frmMain
     Private Sub btnExploreDirectoryRemote_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnExploreDirectoryRemote.Click
 
         ' Call Explorer for CurMediaDir
-        Process.Start("Explorer.exe", CurMediaDir)
+        Process.Start("Explorer.exe", CurMediaDir.TrimEnd("\"c))
 
     End Sub
 

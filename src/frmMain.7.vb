@@ -4,6 +4,10 @@ Imports RMStrings
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
+    Private Function GetString(ByVal Label As String) As String
+        Return RMStrings.GetString(Label)
+    End Function
+
     ''' <summary>
     ''' Nothing is done while dragging. The value is sent and applied only on MouseUp, so one
     ''' data-channel message goes out per release.
@@ -31,7 +35,7 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Sub comboCallId_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub comboCallId_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles comboCallId.TextChanged
         ' More than two characters are needed, e.g. "ab" keeps Dial disabled and "abc" enables it.
         btnDial.Enabled = (comboCallId.Text.Length > 2)
     End Sub
@@ -59,7 +63,7 @@ Partial Public Class frmMain
         HandleComboCallTextChanged(1)
         ' And binds tighter than Or, so the button shows either when all four first conditions
         ' hold, or whenever the second state test passes, whatever the text is.
-        btnDial.Visible = cfgIsGarroza = 1 And _
+        btnDial.Visible = cfgIsTechliner = 1 And _
                            IsState(VidConfState, 1, 0, 0, 0, 0) And _
                            (comboCallId.Text.IndexOf("...") = -1) And _
                            Not comboCallId.Text = "" _

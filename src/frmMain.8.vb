@@ -7,8 +7,6 @@ Imports VBTools
 Partial Public Class frmMain
 	Inherits System.Windows.Forms.Form
 	
-	Public Const VidConfState_DialingOut As Integer = 64
-	Public Const VidConfState_InConference As Integer = 512
 	
 	Private Sub AxVideoGrabberNET1_OnFrameProgress(ByVal sender As System.Object, ByVal e As Axvidgrab_NET.IVideoGrabberNETEvents_OnFrameProgressEvent) Handles AxVideoGrabberNET1.OnFrameProgress
 		Dim iFrameNumber As Integer

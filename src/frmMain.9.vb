@@ -478,7 +478,7 @@ Partial Public Class frmMain
         End If
 
     End Function
-    Private Sub ft_FileTransferStarted(ByVal fileTransferID As String, ByVal fullFilePath As String, ByVal fileSize As UInteger, ByVal isIncomingTransfer As Boolean, ByVal member As VidConfWrapLib.member)
+    Private Sub ft_FileTransferStarted(ByVal fileTransferID As String, ByVal fullFilePath As String, ByVal fileSize As UInteger, ByVal isIncomingTransfer As Boolean, ByVal member As VidConfWrapLib.member) Handles ftIF.FileTransferStarted
         Dim msg As String
 
         SetState(VidConfState, VidConfState_TransferingFile)
@@ -499,7 +499,7 @@ Partial Public Class frmMain
             AddLog(msg)
         End If
     End Sub
-    Private Sub ft_FileTransferCompleted(ByVal fileTransferID As String)
+    Private Sub ft_FileTransferCompleted(ByVal fileTransferID As String) Handles ftIF.FileTransferCompleted
         Dim ListItem As New ListViewItem
 
         UnSetState(VidConfState, VidConfState_TransferingFile)
@@ -551,13 +551,13 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Sub ft_FileTransferAborted(ByVal fileTransferID As String)
+    Private Sub ft_FileTransferAborted(ByVal fileTransferID As String) Handles ftIF.FileTransferAborted
         Dim msg As String
         msg = "[VIDCONF_FILE_TRANSFER] FileTransferAborted fileTransferID=" & fileTransferID
         AddLog(msg)
     End Sub
 
-    Private Sub ft_FileTransferProgress(ByVal fileTransferID As String, ByVal transferredBytes As UInteger)
+    Private Sub ft_FileTransferProgress(ByVal fileTransferID As String, ByVal transferredBytes As UInteger) Handles ftIF.FileTransferProgress
         Dim strText As String
         If FileTransfer_isIncoming Then
             strText = GetString("msgReceivingFile") & "... "
@@ -578,7 +578,7 @@ Partial Public Class frmMain
     ''' The file transfer and sharing interfaces are requested only once the data conference reports
     ''' that it is ready.
     ''' </summary>
-    Private Sub dc2IF_Ready()
+    Private Sub dc2IF_Ready() Handles dcIF2.Ready
         Dim msg As String
         msg = "Event: DcReady IsReady=" & dcIF2.IsReady.ToString
         AddLog(msg)

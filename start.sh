@@ -1,0 +1,22 @@
+#!/usr/bin/env bash
+# Starts VideoAssistance under Mono with its stand-ins: builds what is needed, starts the
+# conference server stand-in on 127.0.0.1:8765 and runs the program (under Xvfb when there is no
+# display) from its output folder, where Process.Start finds the Explorer stand-in.
+set -euo pipefail
+cd "$(dirname "$0")"
+root=$PWD
+out=src/bin/Debug/net48
+dotnet build src/VideoAssistance.vbproj -nologo -v q -clp:ErrorsOnly
+dotnet build stubs/ConferenceServer/ConferenceServer.vbproj -nologo -v q -clp:ErrorsOnly
+bash stubs/Win32/build.sh "$out"
+export MONO_IOMAP=all
+export VA_STUB_USERS=${VA_STUB_USERS:-$root/stubs/users.txt}
+mono stubs/ConferenceServer/bin/Debug/net48/ConferenceServer.exe 8765 &
+server=$!
+trap 'kill $server 2>/dev/null || true' EXIT
+cd "$out"
+if [ -n "${DISPLAY:-}" ]; then
+  mono VideoAssistance.exe "$@"
+else
+  xvfb-run -a -s "-screen 0 1280x1024x24" mono VideoAssistance.exe "$@"
+fi
