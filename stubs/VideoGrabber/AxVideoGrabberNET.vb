@@ -840,7 +840,7 @@ Namespace Global.Axvidgrab_NET
             PaintPicture(e.Graphics, ClientSize)
         End Sub
 
-        Friend Sub PaintPicture(ByVal g As Graphics, ByVal area As Size)
+        Private Sub PaintPicture(ByVal g As Graphics, ByVal area As Size)
             g.Clear(Color.Black)
             Dim r As Rectangle = PictureRect(area)
             If shownFrame IsNot Nothing AndAlso Not logoShown Then g.DrawImage(shownFrame, r)
@@ -860,19 +860,21 @@ Namespace Global.Axvidgrab_NET
             Return If(shownFrame IsNot Nothing AndAlso r.Contains(p), 0, -1)
         End Function
 
-        Friend Sub VideoMouseDown(ByVal e As MouseEventArgs, ByVal area As Size)
+        ' Input of the control and of the full-screen window (sender).
+        Private Sub Picture_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles MyBase.MouseDown
+            If sender Is Me Then Focus()
             Dim x, y As Integer
-            Dim window As Integer = ToVideo(e.Location, area, x, y)
+            Dim window As Integer = ToVideo(e.Location, CType(sender, Control).ClientSize, x, y)
             RaiseEvent OnMouseDown(Me, New IVideoGrabberNETEvents_OnMouseDownEvent(window, x, y))
         End Sub
 
-        Friend Sub VideoMouseMove(ByVal e As MouseEventArgs, ByVal area As Size)
+        Private Sub Picture_MouseMove(ByVal sender As Object, ByVal e As MouseEventArgs) Handles MyBase.MouseMove
             Dim x, y As Integer
-            Dim window As Integer = ToVideo(e.Location, area, x, y)
+            Dim window As Integer = ToVideo(e.Location, CType(sender, Control).ClientSize, x, y)
             RaiseEvent OnMouseMove(Me, New IVideoGrabberNETEvents_OnMouseMoveEvent(window, x, y))
         End Sub
 
-        Friend Sub VideoMouseUp(ByVal e As MouseEventArgs)
+        Private Sub Picture_MouseUp(ByVal sender As Object, ByVal e As MouseEventArgs) Handles MyBase.MouseUp
             Dim button As Integer = 0
             If e.Button = MouseButtons.Left Then button = 1
             If e.Button = MouseButtons.Right Then button = 2
@@ -880,29 +882,13 @@ Namespace Global.Axvidgrab_NET
             RaiseEvent OnMouseUp(Me, New IVideoGrabberNETEvents_OnMouseUpEvent(button))
         End Sub
 
-        Friend Sub VideoDoubleClick()
+        Private Sub Picture_DoubleClick(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.DoubleClick
             RaiseEvent OnDblClick(Me, EventArgs.Empty)
         End Sub
 
-        Private Sub Control_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles MyBase.MouseDown
-            Focus()
-            VideoMouseDown(e, ClientSize)
-        End Sub
-
-        Private Sub Control_MouseMove(ByVal sender As Object, ByVal e As MouseEventArgs) Handles MyBase.MouseMove
-            VideoMouseMove(e, ClientSize)
-        End Sub
-
-        Private Sub Control_MouseUp(ByVal sender As Object, ByVal e As MouseEventArgs) Handles MyBase.MouseUp
-            VideoMouseUp(e)
-        End Sub
-
-        Private Sub Control_DoubleClick(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.DoubleClick
-            VideoDoubleClick()
-        End Sub
-
-        Private Sub Control_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles MyBase.KeyDown
+        Private Sub Picture_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles MyBase.KeyDown
             RaiseEvent OnKeyPress(Me, New IVideoGrabberNETEvents_OnKeyPressEvent(e.KeyCode))
+            If sender IsNot Me AndAlso e.KeyCode = Keys.Escape Then Display_FullScreen = False
         End Sub
 
         Private Sub Control_Resize(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Resize
@@ -916,7 +902,14 @@ Namespace Global.Axvidgrab_NET
             End Get
             Set(ByVal value As Boolean)
                 If value AndAlso fullScreen Is Nothing Then
-                    fullScreen = New FullScreenForm(Me)
+                    fullScreen = New FullScreenForm(Screen.FromControl(Me).Bounds) With {.Cursor = Cursor}
+                    AddHandler fullScreen.Paint, Sub(s, e) PaintPicture(e.Graphics, CType(s, Control).ClientSize)
+                    AddHandler fullScreen.MouseDown, AddressOf Picture_MouseDown
+                    AddHandler fullScreen.MouseMove, AddressOf Picture_MouseMove
+                    AddHandler fullScreen.MouseUp, AddressOf Picture_MouseUp
+                    AddHandler fullScreen.DoubleClick, AddressOf Picture_DoubleClick
+                    AddHandler fullScreen.KeyDown, AddressOf Picture_KeyDown
+                    AddHandler fullScreen.FormClosed, Sub(s, e) If fullScreen Is s Then fullScreen = Nothing
                     fullScreen.Show()
                     fullScreen.Activate()
                 ElseIf Not value AndAlso fullScreen IsNot Nothing Then
@@ -927,15 +920,6 @@ Namespace Global.Axvidgrab_NET
                 End If
             End Set
         End Property
-
-        Friend Sub FullScreenKey(ByVal key As Keys)
-            RaiseEvent OnKeyPress(Me, New IVideoGrabberNETEvents_OnKeyPressEvent(key))
-            If key = Keys.Escape Then Display_FullScreen = False
-        End Sub
-
-        Friend Sub FullScreenClosed(ByVal window As FullScreenForm)
-            If fullScreen Is window Then fullScreen = Nothing
-        End Sub
 
         Protected Overrides Sub Dispose(ByVal disposing As Boolean)
             If disposing Then

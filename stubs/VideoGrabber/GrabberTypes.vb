@@ -84,51 +84,18 @@ Namespace Global.Axvidgrab_NET
     Public Class IVideoGrabberNETEvents_OnDeviceArrivalOrRemovalEvent
     End Class
 
-    ''' <summary>Borderless window covering the screen that shows the control's picture (Display_FullScreen).</summary>
+    ''' <summary>Borderless double-buffered window covering the screen (Display_FullScreen); the control paints it and handles its input.</summary>
     Friend Class FullScreenForm
         Inherits Form
 
-        Private ReadOnly grabber As AxVideoGrabberNET
-
-        Public Sub New(ByVal grabber As AxVideoGrabberNET)
-            Me.grabber = grabber
+        Public Sub New(ByVal area As Rectangle)
             FormBorderStyle = FormBorderStyle.None
             StartPosition = FormStartPosition.Manual
-            Bounds = Screen.FromControl(grabber).Bounds
+            Bounds = area
             BackColor = Color.Black
             ShowInTaskbar = False
             TopMost = True
             DoubleBuffered = True
-            Cursor = grabber.Cursor
-        End Sub
-
-        Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
-            grabber.PaintPicture(e.Graphics, ClientSize)
-        End Sub
-
-        Protected Overrides Sub OnKeyDown(ByVal e As KeyEventArgs)
-            grabber.FullScreenKey(e.KeyCode)
-        End Sub
-
-        Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
-            grabber.VideoMouseDown(e, ClientSize)
-        End Sub
-
-        Protected Overrides Sub OnMouseMove(ByVal e As MouseEventArgs)
-            grabber.VideoMouseMove(e, ClientSize)
-        End Sub
-
-        Protected Overrides Sub OnMouseUp(ByVal e As MouseEventArgs)
-            grabber.VideoMouseUp(e)
-        End Sub
-
-        Protected Overrides Sub OnDoubleClick(ByVal e As EventArgs)
-            grabber.VideoDoubleClick()
-        End Sub
-
-        Protected Overrides Sub OnFormClosed(ByVal e As FormClosedEventArgs)
-            grabber.FullScreenClosed(Me)
-            MyBase.OnFormClosed(e)
         End Sub
     End Class
 End Namespace
