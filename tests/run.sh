@@ -8,10 +8,12 @@ dotnet build tests/VideoAssistance.Tests/VideoAssistance.Tests.vbproj -nologo -v
 dotnet build stubs/ConferenceServer/ConferenceServer.vbproj -nologo -v q -clp:ErrorsOnly
 out=tests/VideoAssistance.Tests/bin/Debug/net48
 bash stubs/Win32/build.sh "$out"
+port=${VA_TEST_PORT:-8765}
+sed -i "s|127.0.0.1:8765/|127.0.0.1:$port/|" "$out/VideoAssistance.Tests.dll.config"
 runner=$(dotnet nuget locals global-packages -l | sed 's/^global-packages: //')/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe
 export HOME=$(mktemp -d) MONO_IOMAP=all
 export VA_STUB_USERS=$PWD/stubs/users.txt VA_STUB_REMOTE=$HOME/remote.txt
-mono stubs/ConferenceServer/bin/Debug/net48/ConferenceServer.exe 8765 > "$HOME/server.log" 2>&1 &
+mono stubs/ConferenceServer/bin/Debug/net48/ConferenceServer.exe "$port" > "$HOME/server.log" 2>&1 &
 server=$!
 trap 'kill $server 2>/dev/null || true' EXIT
 set +e

@@ -81,6 +81,28 @@ Public Module Ui
         Return CType(Marshaller.Invoke(work), T)
     End Function
 
+    ''' <summary>Starts work on the UI thread without waiting for it, e.g. a click that opens a modal window.</summary>
+    Public Sub Post(work As Action)
+        Start()
+        Marshaller.BeginInvoke(work)
+    End Sub
+
+    ''' <summary>Raises a control's event as the user's action does, through its protected On... method (e.g. "OnClick").</summary>
+    Public Sub Raise(target As Control, onMethod As String, Optional args As EventArgs = Nothing)
+        Dim m = target.GetType().GetMethod(onMethod, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance)
+        Run(Sub() m.Invoke(target, {If(args, EventArgs.Empty)}))
+    End Sub
+
+    ''' <summary>The open window of type T, once it is shown; Nothing after the time-out.</summary>
+    Public Function OpenForm(Of T As Form)(Optional seconds As Double = 10) As T
+        Dim found As T = Nothing
+        WaitFor(Function()
+                    found = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(f) f.Visible)
+                    Return found IsNot Nothing
+                End Function, seconds)
+        Return found
+    End Function
+
     ''' <summary>Lets the UI thread work (timers, events) until the condition holds; False after the time-out.</summary>
     Public Function WaitFor(condition As Func(Of Boolean), Optional seconds As Double = 10) As Boolean
         Dim deadline = DateTime.Now.AddSeconds(seconds)
