@@ -1,6 +1,7 @@
 #!/usr/bin/env bash
 # Starts VideoAssistance under Mono with its stand-ins: builds what is needed, starts the
-# conference server stand-in on 127.0.0.1:8765 and runs the program (under Xvfb when there is no
+# conference server stand-in on 127.0.0.1:8765 (or $VA_PORT) and runs the program (under Xvfb
+# when there is no
 # display) from its output folder, where Process.Start finds the Explorer stand-in.
 set -euo pipefail
 cd "$(dirname "$0")"
@@ -9,9 +10,11 @@ out=src/bin/Debug/net48
 dotnet build src/VideoAssistance.vbproj -nologo -v q -clp:ErrorsOnly
 dotnet build stubs/ConferenceServer/ConferenceServer.vbproj -nologo -v q -clp:ErrorsOnly
 bash stubs/Win32/build.sh "$out"
+port=${VA_PORT:-8765}
+sed -i "s|127.0.0.1:[0-9]*/|127.0.0.1:$port/|" "$out/VideoAssistance.exe.config"
 export MONO_IOMAP=all
 export VA_STUB_USERS=${VA_STUB_USERS:-$root/stubs/users.txt}
-mono stubs/ConferenceServer/bin/Debug/net48/ConferenceServer.exe 8765 &
+mono stubs/ConferenceServer/bin/Debug/net48/ConferenceServer.exe "$port" &
 server=$!
 trap 'kill $server 2>/dev/null || true' EXIT
 cd "$out"
