@@ -1,8 +1,8 @@
 #!/usr/bin/env bash
 # Starts VideoAssistance under Mono with its stand-ins: builds what is needed, starts the
 # conference server stand-in on 127.0.0.1:8765 (or $VA_PORT) and runs the program (under Xvfb
-# when there is no
-# display) from its output folder, where Process.Start finds the Explorer stand-in.
+# when there is no display) from its output folder, where Process.Start finds the Explorer
+# stand-in.
 set -euo pipefail
 cd "$(dirname "$0")"
 root=$PWD
