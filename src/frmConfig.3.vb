@@ -208,7 +208,6 @@ Partial Public Class frmConfig
         Me.cboVideoDevices.DropDownWidth = 200
         Me.cboVideoDevices.Font = New System.Drawing.Font("Tahoma", 8.25!)
         Me.cboVideoDevices.ForeColor = System.Drawing.SystemColors.WindowText
-        Me.cboVideoDevices.ItemHeight = 13
         Me.cboVideoDevices.Location = New System.Drawing.Point(16, 26)
         Me.cboVideoDevices.Name = "cboVideoDevices"
         Me.cboVideoDevices.RightToLeft = System.Windows.Forms.RightToLeft.No
@@ -242,7 +241,6 @@ Partial Public Class frmConfig
         Me.cboAudioDevices.DropDownWidth = 200
         Me.cboAudioDevices.Font = New System.Drawing.Font("Tahoma", 8.25!)
         Me.cboAudioDevices.ForeColor = System.Drawing.SystemColors.WindowText
-        Me.cboAudioDevices.ItemHeight = 13
         Me.cboAudioDevices.Location = New System.Drawing.Point(16, 26)
         Me.cboAudioDevices.Name = "cboAudioDevices"
         Me.cboAudioDevices.RightToLeft = System.Windows.Forms.RightToLeft.No
@@ -257,7 +255,6 @@ Partial Public Class frmConfig
         Me.cboAudioInputs.DropDownWidth = 200
         Me.cboAudioInputs.Font = New System.Drawing.Font("Tahoma", 8.25!)
         Me.cboAudioInputs.ForeColor = System.Drawing.SystemColors.WindowText
-        Me.cboAudioInputs.ItemHeight = 13
         Me.cboAudioInputs.Location = New System.Drawing.Point(160, 26)
         Me.cboAudioInputs.Name = "cboAudioInputs"
         Me.cboAudioInputs.RightToLeft = System.Windows.Forms.RightToLeft.No
@@ -348,7 +345,6 @@ Partial Public Class frmConfig
         Me.comboLastDirs.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.comboLastDirs.DropDownWidth = 400
         Me.comboLastDirs.Font = New System.Drawing.Font("Tahoma", 8.25!)
-        Me.comboLastDirs.ItemHeight = 13
         Me.comboLastDirs.Location = New System.Drawing.Point(16, 32)
         Me.comboLastDirs.MaxDropDownItems = 20
         Me.comboLastDirs.Name = "comboLastDirs"
@@ -384,7 +380,6 @@ Partial Public Class frmConfig
         Me.cboLangage.DropDownWidth = 120
         Me.cboLangage.Font = New System.Drawing.Font("Tahoma", 8.25!)
         Me.cboLangage.ForeColor = System.Drawing.SystemColors.WindowText
-        Me.cboLangage.ItemHeight = 13
         Me.cboLangage.Location = New System.Drawing.Point(144, 68)
         Me.cboLangage.Name = "cboLangage"
         Me.cboLangage.RightToLeft = System.Windows.Forms.RightToLeft.No
@@ -634,7 +629,6 @@ Partial Public Class frmConfig
         Me.comboServers.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.comboServers.DropDownWidth = 200
         Me.comboServers.Font = New System.Drawing.Font("Tahoma", 9.0!)
-        Me.comboServers.ItemHeight = 14
         Me.comboServers.Location = New System.Drawing.Point(16, 48)
         Me.comboServers.MaxDropDownItems = 20
         Me.comboServers.Name = "comboServers"
