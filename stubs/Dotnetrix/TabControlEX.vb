@@ -42,7 +42,8 @@ Namespace Global.Dotnetrix.Controls
         Protected Overrides Sub OnSelecting(ByVal e As TabControlCancelEventArgs)
             Dim args As New TabPageChangeEventArgs(e.TabPage)
             RaiseEvent SelectedIndexChanging(Me, args)
-            If args.Cancel Then e.Cancel = True
+            ' Mono marks the next tab selected before asking, so a refused tab is repainted afterwards.
+            If args.Cancel Then e.Cancel = True : Invalidate()
             MyBase.OnSelecting(e)
         End Sub
 
