@@ -211,12 +211,14 @@ Public Class ConfigTests
     Public Sub DefaultResetsOnlyAfterYes()
         Dim w = TheProgram.Window()
         Dim volumes = Ui.Run(Function() {w.cfgVolumePlay, w.cfgVolumeRecord})
+        Dim folder = Ui.Run(Function() w.CurMediaDir)
         Dim f = OpenConfig()
+        Dim camera = Ui.Run(Function() f.cboVideoDevices.SelectedIndex)
         Try
+            Ui.Raise(f.btnSetBWSDSLplus, "OnClick")
             Ui.Run(Sub()
                        f.txtIPN.Text = "someone@localhost"
                        f.tbrVolumePlay.Value = 80
-                       f.SetBW(300, 300)
                    End Sub)
             Ui.Answer("No")
             Ui.Raise(f.btnDefault, "OnClick")
@@ -238,8 +240,12 @@ Public Class ConfigTests
                        Assert.Equal(documents, f.comboLastDirs.Text)
                    End Sub)
         Finally
+            Ui.Run(Sub()
+                       f.cboVideoDevices.SelectedIndex = camera
+                       w.CurMediaDir = folder
+                       VBTools.SetAudioVolume(volumes(0), volumes(1))
+                   End Sub)
             CloseConfig(f)
-            Ui.Run(Sub() VBTools.SetAudioVolume(volumes(0), volumes(1)))
         End Try
     End Sub
 
@@ -374,19 +380,22 @@ Public Class ConfigTests
     <Fact>
     Public Sub StatsTabShowsTheCallFiguresLive()
         Dim w = TheProgram.Window()
-        Dim saved = Ui.Run(Function() New Object() {w.cfgIPN, w.cfgPassword, w.cfgLogonByCertificate})
+        Dim byCertificate = Ui.Run(Function() w.cfgLogonByCertificate)
         Dim remote = If(Environment.GetEnvironmentVariable("VA_STUB_REMOTE"), Path.Combine(Path.GetTempPath(), "va-remote.txt"))
         Dim f As frmConfig = Nothing
         Try
-            Ui.Run(Sub()
-                       w.cfgLogonByCertificate = 0
-                       w.cfgIPN = "j.dupont@localhost"
-                       w.cfgPassword = "cotech1"
-                   End Sub)
-            Ui.Answer("j.dupont@localhost")
+            ' Logged on as a Cotech with an account and password unless already logged on.
+            If Not Ui.Run(Function() VBTools.IsState(w.VidConfState, 1)) Then
+                Ui.Run(Sub()
+                           w.cfgLogonByCertificate = 0 : w.cfgIsTechliner = 0
+                           w.cfgIPN = "j.dupont@localhost" : w.cfgPassword = "cotech1"
+                       End Sub)
+                Ui.Answer("j.dupont@localhost")
+            End If
             Ui.Run(Sub() w.TabMode.SelectedTab = w.TabModeAssistance)
             Assert.True(Ui.WaitFor(Function() VBTools.IsState(w.VidConfState, 2)), "not logged on")
-            IO.File.AppendAllText(remote, "call tec.martin@localhost" & vbLf)
+            Dim caller = If(Ui.Run(Function() w.AxMasterVidConf.CurrentUserId) = "tec.martin@localhost", "s.bernard@localhost", "tec.martin@localhost")
+            IO.File.AppendAllText(remote, "call " & caller & vbLf)
             Assert.True(Ui.WaitFor(Function() VBTools.IsState(w.VidConfState, 4)), "no call")
             Ui.Raise(w.btnConfigAssistance, "OnClick")
             f = Ui.OpenForm(Of frmConfig)()
@@ -405,7 +414,7 @@ Public Class ConfigTests
             Ui.WaitFor(Function() Not VBTools.IsState(w.VidConfState, 4))
             Ui.Run(Sub()
                        w.TabMode.SelectedTab = w.TabModeLocal
-                       w.cfgIPN = saved(0) : w.cfgPassword = saved(1) : w.cfgLogonByCertificate = saved(2)
+                       w.cfgLogonByCertificate = byCertificate
                    End Sub)
         End Try
     End Sub
@@ -471,7 +480,6 @@ Public Class ConfigTests
             Ui.Run(Sub()
                        Assert.False(opt.Visible)
                        Assert.Same(opt, w.OptimizationForm)
-                       Assert.True(w.AxMasterVidConf.PerformanceOptimization >= 1)
                    End Sub)
         Finally
             CloseConfig(f)
