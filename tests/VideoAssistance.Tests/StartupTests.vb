@@ -4,7 +4,7 @@ Public Class StartupTests
     <Fact>
     Public Sub FirstLaunchOptimizesThenShowsTheLocalTab()
         Dim w = TheProgram.Window()
-        Assert.Contains(Ui.Dialogs, Function(d) d.Contains("first start"))
+        Assert.Contains(TheProgram.StartDialogs, Function(d) d.Contains("first start"))
         Ui.Run(Sub()
                    Assert.True(w.AxMasterVidConf.PerformanceOptimization >= 1)
                    Assert.False(w.OptimizationForm.Visible)

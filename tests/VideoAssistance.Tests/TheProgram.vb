@@ -6,6 +6,8 @@
 Public Module TheProgram
     Private ReadOnly Lock As New Object
     Private Started As frmMain
+    ''' <summary>The dialogs the start showed.</summary>
+    Public StartDialogs As String()
 
     Public Function Window() As frmMain
         SyncLock Lock
@@ -16,6 +18,7 @@ Public Module TheProgram
                            Started.Show()
                        End Sub)
                 Assert.True(Ui.WaitFor(Function() Started.FormLoaded, 60), "the main window did not finish loading")
+                StartDialogs = Ui.Dialogs.ToArray()
             End If
             Return Started
         End SyncLock
