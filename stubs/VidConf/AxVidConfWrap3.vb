@@ -357,10 +357,12 @@ Namespace Global.AxVidConfWrapLib
             Return 0
         End Function
 
+        ' The call ends (ConferenceClosed) once the program is back in its message loop.
         Public Function HangUp(ByVal reason As String) As Integer
             If Not (connected OrElse dialing <> "" OrElse incoming <> "") Then Return 0
             Trace("hangup")
-            EndCall(True)
+            callSeq += 1
+            Later(1, Sub() EndCall(True))
             Return 0
         End Function
 
@@ -691,7 +693,10 @@ Namespace Global.AxVidConfWrapLib
                     Using g = Graphics.FromImage(b)
                         Render(g, size.Width, size.Height)
                     End Using
-                    b.Save(fileName, System.Drawing.Imaging.ImageFormat.Bmp)
+                    ' Through a file stream, so that a Windows path reaches the right file.
+                    Using fs As New FileStream(fileName, FileMode.Create)
+                        b.Save(fs, System.Drawing.Imaging.ImageFormat.Bmp)
+                    End Using
                 End Using
                 Return 0
             Catch
@@ -746,7 +751,7 @@ Namespace Global.AxVidConfWrapLib
             End Get
             Set(ByVal value As Boolean)
                 If value AndAlso fullScreen Is Nothing Then
-                    Dim form As New Form With {.FormBorderStyle = FormBorderStyle.None, .WindowState = FormWindowState.Maximized, .TopMost = True, .KeyPreview = True}
+                    Dim form As New Form With {.FormBorderStyle = FormBorderStyle.None, .StartPosition = FormStartPosition.Manual, .Bounds = Screen.PrimaryScreen.Bounds, .TopMost = True, .KeyPreview = True}
                     AddHandler form.Paint, Sub(s, e) Render(e.Graphics, form.ClientSize.Width, form.ClientSize.Height)
                     AddHandler form.KeyDown, Sub(s, e) If e.KeyCode = Keys.Escape Then DisplayVideoAsFullScreen = False
                     AddHandler form.DoubleClick, Sub() DisplayVideoAsFullScreen = False
