@@ -627,7 +627,7 @@ End Sub
 Private Sub btnInfinityRemote_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnInfinityRemote.Click
 
     If Not cfgAutoFocus Then
-        tbrFocus.Value = tbrFocus.Minimum
+        tbrFocusRemote.Value = tbrFocusRemote.Minimum
         ' Reuses the remote scroll handler so the infinity position is applied the same way as a
         ' drag.
         tbrFocusRemote_Scroll(Nothing, Nothing)
