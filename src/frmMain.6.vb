@@ -585,7 +585,7 @@ Partial Public Class frmMain
 
                         'Sauvegarder l'image.
                         img = Image.FromStream(fs)
-                        img.Save(imgPhotoFileName, Imaging.ImageFormat.Jpeg)
+                        img.Save(imgPhotoFileName.Replace("\", System.IO.Path.DirectorySeparatorChar), Imaging.ImageFormat.Jpeg)
 
                     Catch ex As Exception
 
