@@ -92,7 +92,7 @@ Partial Public Class frmMain
         LocalVideo = AxMasterVidConf
 
         ' If no slave's RemoteUserId matches, RemoteVideo keeps the control it referenced after
-        ' the previous call, which is the master if that call swapped.
+        ' the previous call, unless that call swapped and left it on the master.
         If AxSlaveVidConf1.RemoteUserId = CurrentlyShowedParticipant Then
             RemoteVideo = AxSlaveVidConf1
         ElseIf AxSlaveVidConf2.RemoteUserId = CurrentlyShowedParticipant Then
@@ -101,6 +101,8 @@ Partial Public Class frmMain
             RemoteVideo = AxSlaveVidConf3
         ElseIf AxSlaveVidConf4.RemoteUserId = CurrentlyShowedParticipant Then
             RemoteVideo = AxSlaveVidConf4
+        ElseIf RemoteVideo Is LocalVideo Then
+            RemoteVideo = AxSlaveVidConf1
         End If
 
         ' Only a slave that carries a user id is shown.
