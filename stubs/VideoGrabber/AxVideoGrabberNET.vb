@@ -548,7 +548,10 @@ Namespace Global.Axvidgrab_NET
                 Return False
             End If
             Try
-                shownFrame.Save(fileName, ImageFormat.Jpeg)
+                ' Through a FileStream, whose path Mono maps (MONO_IOMAP); Image.Save(path) hands it to GDI+ as is.
+                Using file As New FileStream(fileName, FileMode.Create)
+                    shownFrame.Save(file, ImageFormat.Jpeg)
+                End Using
                 Return True
             Catch ex As Exception
                 Log("error", "CaptureFrameTo " & fileName & ": " & ex.Message)
@@ -880,6 +883,7 @@ Namespace Global.Axvidgrab_NET
             If e.Button = MouseButtons.Right Then button = 2
             If e.Button = MouseButtons.Middle Then button = 4
             RaiseEvent OnMouseUp(Me, New IVideoGrabberNETEvents_OnMouseUpEvent(button))
+            KeepFullScreenFocus(sender)
         End Sub
 
         Private Sub Picture_DoubleClick(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.DoubleClick
@@ -889,6 +893,13 @@ Namespace Global.Axvidgrab_NET
         Private Sub Picture_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles MyBase.KeyDown
             RaiseEvent OnKeyPress(Me, New IVideoGrabberNETEvents_OnKeyPressEvent(e.KeyCode))
             If sender IsNot Me AndAlso e.KeyCode = Keys.Escape Then Display_FullScreen = False
+            KeepFullScreenFocus(sender)
+        End Sub
+
+        ' A dialog the program opens from these events takes the keyboard; once it is closed the
+        ' full-screen window takes it back, so its keys (Esc, P, D...) keep working.
+        Private Sub KeepFullScreenFocus(ByVal sender As Object)
+            If fullScreen IsNot Nothing AndAlso sender Is fullScreen Then fullScreen.Focus()
         End Sub
 
         Private Sub Control_Resize(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Resize
