@@ -606,7 +606,7 @@ Module VBTools
                 If iData.GetDataPresent(GetType(System.Drawing.Bitmap)) Then
                     Dim saveImage As System.Drawing.Bitmap = CType(iData.GetData( _
                           GetType(System.Drawing.Bitmap)), System.Drawing.Bitmap)
-                    saveImage.Save(theFile, System.Drawing.Imaging.ImageFormat.Jpeg)
+                    saveImage.Save(theFile.Replace("\", Path.DirectorySeparatorChar), System.Drawing.Imaging.ImageFormat.Jpeg)
                     ' Passing True plays the sound synchronously, so the call returns only after
                     ' playback.
                     VBTools.Sound.PlayWaveResource("snapshot.wav", True)
