@@ -458,7 +458,7 @@ Partial Public Class frmMain
                 Array.Sort(stDateArray, stNameArray)
 
                 ' Archive the oldest, starting time from those newer than the cfgMaxNbMediaFileToKeep setting
-                For j = 0 To i - cfgMaxNbMediaFileToKeep
+                For j = 0 To i - cfgMaxNbMediaFileToKeep - 1
                     Try
                         ' CurMediaDir and cfgArchivingDirectory are joined by plain concatenation,
                         ' so both must end with a path separator. A failed move leaves the file
