@@ -11,17 +11,22 @@ bash stubs/Win32/build.sh "$out"
 port=${VA_TEST_PORT:-8765}
 sed -i "s|127.0.0.1:8765/|127.0.0.1:$port/|" "$out/VideoAssistance.Tests.dll.config"
 runner=$(dotnet nuget locals global-packages -l | sed 's/^global-packages: //')/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe
-export HOME=$(mktemp -d) MONO_IOMAP=all
-export VA_STUB_USERS=$PWD/stubs/users.txt VA_STUB_REMOTE=$HOME/remote.txt
-mono stubs/ConferenceServer/bin/Debug/net48/ConferenceServer.exe "$port" > "$HOME/server.log" 2>&1 &
+work=$(mktemp -d)
+export MONO_IOMAP=all VA_STUB_USERS=$PWD/stubs/users.txt VA_STUB_REMOTE=$work/remote.txt
+mono stubs/ConferenceServer/bin/Debug/net48/ConferenceServer.exe "$port" > "$work/server.log" 2>&1 &
 server=$!
 trap 'kill $server 2>/dev/null || true' EXIT
 set +e
 cd "$out"
-xvfb-run -a -s "-screen 0 1280x1024x24" mono "$runner" VideoAssistance.Tests.dll -parallel none -noshadow -xml "$HOME/results.xml" "$@"
-status=$?
+# Mono at times hangs unloading the test domain after the run and writes no results: run again then.
+for attempt in 1 2; do
+  export HOME=$(mktemp -d)
+  xvfb-run -a -s "-screen 0 1280x1024x24" mono "$runner" VideoAssistance.Tests.dll -parallel none -noshadow -xml "$work/results.xml" "$@"
+  status=$?
+  [ -f "$work/results.xml" ] && break
+done
 set -e
-python3 - "$HOME/results.xml" <<'PY'
+python3 - "$work/results.xml" <<'PY'
 import sys, xml.etree.ElementTree as ET
 a = ET.parse(sys.argv[1]).getroot().find('assembly')
 print(f"{int(a.get('passed'))} passed, {int(a.get('failed'))} failed, {int(a.get('skipped'))} skipped")
