@@ -111,9 +111,9 @@ Partial Public Class frmMain
                 cpt = cpt + 1
             End While
 
-            If RK.GetValue("LastDirUsed").Length > 0 Then
+            If RK.GetValue("LastDirUsed", "").Length > 0 Then
                 CurMediaDir = RK.GetValue("LastDirUsed")
-            Else
+            ElseIf LastMediaDirs(0) <> "" Then
                 CurMediaDir = LastMediaDirs(0)
             End If
 
