@@ -12,12 +12,11 @@ Partial Public Class frmCertificate
     End Sub
 
     ''' <summary>
-    ''' With nothing selected, SelectedItem is Nothing, so certif is set to Nothing while the result
-    ''' is still OK.
+    ''' With nothing selected, certif is set to Nothing and the result is Cancel.
     ''' </summary>
     Private Sub btnValidCertificate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnValidCertificate.Click
         frmMain.DefInstance.certif = CType(ListBoxCertificate.SelectedItem, Certificate)
-        Me.DialogResult = Windows.Forms.DialogResult.OK
+        Me.DialogResult = If(ListBoxCertificate.SelectedItem Is Nothing, Windows.Forms.DialogResult.Cancel, Windows.Forms.DialogResult.OK)
         Me.Close()
     End Sub
 
@@ -37,7 +36,7 @@ Partial Public Class frmCertificate
     ''' </summary>
     Private Sub ListBoxCertificate_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ListBoxCertificate.DoubleClick
         frmMain.DefInstance.certif = CType(ListBoxCertificate.SelectedItem, Certificate)
-        Me.DialogResult = Windows.Forms.DialogResult.OK
+        Me.DialogResult = If(ListBoxCertificate.SelectedItem Is Nothing, Windows.Forms.DialogResult.Cancel, Windows.Forms.DialogResult.OK)
         Me.Close()
     End Sub
 
