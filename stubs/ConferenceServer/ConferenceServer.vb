@@ -141,13 +141,14 @@ Namespace Global.ConferenceServer
             Return New XElement("CreateConference", New XAttribute("Status", "0"), New XElement("ConferenceId", id))
         End Function
 
-        ' The server calls the chair with the participants as subject, then the online ones join.
+        ' The conference calls the chair (the caller is the conference, by its id) with the
+        ' participants as subject, then the online ones join.
         Private Function StartConference(ByVal cmd As XElement) As XElement
             Dim conf As Conference = FindConference(cmd)
             If conf Is Nothing Then Return Failed("StartConference", "2", "unknown conference")
             If conf.Started Then Return Failed("StartConference", "3", "conference already started")
             conf.Started = True
-            Dim lines As New List(Of String) From {"call " & conf.Chair & " " & String.Join("\n", conf.UsersToCall)}
+            Dim lines As New List(Of String) From {"call " & CStr(cmd.Element("ConferenceId")).Trim() & " " & String.Join("\n", conf.UsersToCall)}
             For Each userId As String In conf.UsersToCall
                 If userId <> conf.Chair AndAlso Not conf.Members.Contains(userId) AndAlso IsOnline(userId) Then
                     conf.Members.Add(userId)
