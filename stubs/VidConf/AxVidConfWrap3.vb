@@ -258,8 +258,13 @@ Namespace Global.AxVidConfWrapLib
             Return True
         End Function
 
+        ' The signature must be the card's (smart card stand-in): SHA-256 hex of "<context>:<challenge>".
         Public Function LogonChallengeResponse(ByVal challenge As String, ByVal signature As String) As Boolean
-            Dim valid = challengeSent IsNot Nothing AndAlso challenge = challengeSent AndAlso signature <> ""
+            Dim expected = ""
+            Using sha = System.Security.Cryptography.SHA256.Create()
+                expected = BitConverter.ToString(sha.ComputeHash(System.Text.Encoding.UTF8.GetBytes(CStr(certificateContext) & ":" & challenge))).Replace("-", "")
+            End Using
+            Dim valid = challengeSent IsNot Nothing AndAlso challenge = challengeSent AndAlso String.Equals(signature, expected, StringComparison.OrdinalIgnoreCase)
             challengeSent = Nothing
             Dim a = If(valid, CertificateOwner(), Nothing)
             StartLogon(a, If(Not valid, 12, If(a Is Nothing, 11, 0)))
