@@ -1,6 +1,7 @@
 ' Stand-in for the VisioClip camera driver's shared interface (SHAREDINTERFACELib), which frmMain
 ' creates as New VisioClipClass. The camera counts as plugged unless VA_STUB_VISIOCLIP is "0"; its
-' settings (focus, autofocus, light, microphone gain) are kept as set.
+' settings (focus, autofocus, light, microphone gain) are kept as set, and with autofocus on the lens
+' moves by itself towards the position where the simulated scene is sharp.
 Namespace Global.SHAREDINTERFACELib
     Public Interface VisioClip
         ReadOnly Property SILState As Integer
@@ -33,7 +34,19 @@ Namespace Global.SHAREDINTERFACELib
             End Get
         End Property
 
+        Private Const SharpFocus As Integer = 12000        ' lens position where the simulated scene is sharp
+        Private focus As Integer
+
+        ' With autofocus on, each reading finds the lens a step (at most 3000) nearer the sharp position.
         Public Property FocusPosition As Integer Implements VisioClip.FocusPosition
+            Get
+                If AutoFocusEnabled Then focus += Math.Sign(SharpFocus - focus) * Math.Min(3000, Math.Abs(SharpFocus - focus))
+                Return focus
+            End Get
+            Set(ByVal value As Integer)
+                focus = Math.Max(0, Math.Min(65535, value))
+            End Set
+        End Property
 
         ' Callers write Booleans as well as the COM values 0 and -1.
         Public Property AutoFocusEnabled As Boolean Implements VisioClip.AutoFocusEnabled
