@@ -58,14 +58,14 @@ Private Sub frmMain_Load(ByVal eventSender As System.Object, ByVal eventArgs As 
 
     'Si une application est déjà ouverte, l'active et quitte l'autre.
     If PrevInstance() Then
-        ' The other instance is looked up by this process's name.
-        procs = Process.GetProcessesByName(Process.GetCurrentProcess.ProcessName)
+        procs = OtherInstances()
         AppActivate(procs(0).Id)
-        ' Application.Exit returns to this handler, so the rest of Load still runs. DoEvents lets
-        ' the queued close messages be processed.
-        System.Windows.Forms.Application.Exit()
         'Permet de surseoir au déchargement de l'application en cours
         System.Windows.Forms.Application.DoEvents()
+        ' Application.Exit returns to this handler, and the rest of Load is skipped. (Under Mono a
+        ' DoEvents after Exit would swallow the quit and keep this instance running.)
+        System.Windows.Forms.Application.Exit()
+        Exit Sub
     End if
     
     'Déclaration de la liste de propagation des vidconfs.
@@ -344,7 +344,7 @@ Private Sub frmMain_Closing(ByVal sender As Object, ByVal e As System.ComponentM
     If not ConfigForm is Nothing then ConfigForm.Close
 
     'Sauvegarde la config
-    SaveRegistryConfig() 'Sauvegarde des preferences utilisateurs
+    If FormLoaded Then SaveRegistryConfig() 'Sauvegarde des preferences utilisateurs
     Application.DoEvents
 
 End Sub
