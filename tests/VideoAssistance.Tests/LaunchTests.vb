@@ -16,6 +16,9 @@ Public Class LaunchTests
     ''' </summary>
     Private Shared Function Launch() As Process
         Dim w = TheProgram.Window()
+        ' No instance of this program file may be running already (the last test's one has ended).
+        Assert.True(Poll(Function() VBTools.OtherInstances().Length = 0, 20),
+                    "running: " & String.Join(", ", VBTools.OtherInstances().Select(Function(p) p.Id & " " & File.ReadAllText("/proc/" & p.Id & "/cmdline").Replace(ChrW(0), " "))))
         Dim media = Path.Combine(Path.GetTempPath(), "va-launch-" & System.Guid.NewGuid().ToString("N")) & "/"
         Directory.CreateDirectory(media)
         Ui.Run(Sub() w.SaveRegistryConfig())
@@ -29,6 +32,7 @@ Public Class LaunchTests
 
     Private Shared Sub Kill(p As Process)
         If p IsNot Nothing AndAlso Not p.HasExited Then p.Kill()
+        If p IsNot Nothing Then p.WaitForExit(10000)   ' gone, so that the next launch is not a second start
     End Sub
 
     Private Shared Function Poll(condition As Func(Of Boolean), seconds As Integer) As Boolean

@@ -1,3 +1,4 @@
+Imports System.Diagnostics
 Imports System.Xml.Linq
 
 ''' <summary>
@@ -7,12 +8,21 @@ Imports System.Xml.Linq
 Public Class ServerTests
     Private Const Chair As String = "tec.martin@localhost"
 
+    ''' <summary>
+    ''' Waits until the condition holds with the UI thread at rest: not inside one of the program's
+    ''' DoEvents or a modal window's loop, where the next action would run in the middle of the last.
+    ''' </summary>
+    Friend Shared Function Settled(condition As Func(Of Boolean)) As Boolean
+        Return Ui.WaitFor(Function() condition() AndAlso
+                              New StackTrace().GetFrames().Count(Function(f) f.GetMethod().Name = "RunLoop" OrElse f.GetMethod().Name = "DoEvents") = 1)
+    End Function
+
     ''' <summary>Not logged on, Local tab (where the preview runs).</summary>
     Friend Shared Sub LogOff(w As frmMain)
         Ui.Run(Sub() w.AxMasterVidConf.Logoff())
-        Assert.True(Ui.WaitFor(Function() w.VidConfState = 0))
+        Assert.True(Settled(Function() w.VidConfState = 0))
         Ui.Run(Sub() w.TabMode.SelectedTab = w.TabModeLocal)
-        Assert.True(Ui.WaitFor(Function() Not w.cfgCameraBusyInVideoGrabber))
+        Assert.True(Settled(Function() Not w.cfgCameraBusyInVideoGrabber))
     End Sub
 
     ''' <summary>Selects the Assistance tab with logon by certificate and the card holding these certificates.</summary>
@@ -29,11 +39,16 @@ Public Class ServerTests
     Private Shared Sub LogOnByCard(w As frmMain, certificate As String)
         LogOff(w)
         SelectAssistanceWithCard(w, certificate)
-        Assert.True(Ui.WaitFor(Function() VBTools.IsState(w.VidConfState, 1)), "not logged on")
+        Assert.True(Settled(Function() VBTools.IsState(w.VidConfState, 1)), "not logged on")
     End Sub
 
+    ''' <summary>How many dialogs with these words were seen.</summary>
+    Private Shared Function Seen(words As String) As Integer
+        Return Ui.Dialogs.Where(Function(d) d.Contains(words)).Count()
+    End Function
+
     Private Shared Function OnLocalTab(w As frmMain) As Boolean
-        Return Ui.WaitFor(Function() w.TabMode.SelectedTab Is w.TabModeLocal AndAlso Not w.cfgCameraBusyInVideoGrabber)
+        Return Settled(Function() w.TabMode.SelectedTab Is w.TabModeLocal AndAlso Not w.cfgCameraBusyInVideoGrabber)
     End Function
 
     ''' <summary>The user clicks into the combo and types; returns once the search has run.</summary>
@@ -68,19 +83,20 @@ Public Class ServerTests
     Public Sub NoCardIsReportedAndSeveralCertificatesAreListedToChooseFrom()
         Dim w = TheProgram.Window()
         LogOff(w)
-        Ui.ClearDialogs()
+        Dim noCard = Seen("Please insert USB Token")
         Ui.Answer("OK")
         SelectAssistanceWithCard(w, "")
-        Assert.True(Ui.DialogShown("Please insert USB Token"))
+        Assert.True(Ui.WaitFor(Function() Seen("Please insert USB Token") > noCard))
         Assert.True(OnLocalTab(w))
 
         ' OK with no certificate chosen: asked to choose one, back to the Local tab.
         SelectAssistanceWithCard(w, "Unknown Card;j.dupont@localhost", modal:=True)
         Dim list = Ui.OpenForm(Of frmCertificate)()
         Assert.Equal({"Unknown Card", "j.dupont@localhost"}, Ui.Run(Function() list.ListBoxCertificate.Items.Cast(Of Object)().Select(Function(c) c.ToString()).ToArray()))
+        Dim noChoice = Seen("Please select a certificate")
         Ui.Raise(list.btnValidCertificate, "OnClick")
         Ui.Answer("OK")
-        Assert.True(Ui.DialogShown("Please select a certificate"))
+        Assert.True(Ui.WaitFor(Function() Seen("Please select a certificate") > noChoice))
         Assert.True(OnLocalTab(w))
 
         ' The chosen certificate signs the server's challenge.
@@ -88,7 +104,7 @@ Public Class ServerTests
         list = Ui.OpenForm(Of frmCertificate)()
         Ui.Run(Sub() list.ListBoxCertificate.SelectedIndex = 1)
         Ui.Raise(list.btnValidCertificate, "OnClick")
-        Assert.True(Ui.WaitFor(Function() VBTools.IsState(w.VidConfState, 1)), "not logged on")
+        Assert.True(Settled(Function() VBTools.IsState(w.VidConfState, 1)), "not logged on")
         Ui.Run(Sub()
                    Assert.Equal("COT:Jean Dupont", w.AxMasterVidConf.LocalDisplayName)
                    Assert.Equal(0, w.cfgIsTechliner)

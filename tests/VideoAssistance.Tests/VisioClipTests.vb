@@ -9,7 +9,7 @@ Public Class VisioClipTests
         Dim w = TheProgram.Window()
         ServerTests.LogOff(w)
         If Not Ui.Run(Function() VBTools.IsState(w.VideoGrabberState, 1)) Then Ui.Raise(w.btnStartPreview, "OnClick")
-        Assert.True(Ui.WaitFor(Function() w.IsVisioClipProxyOpen() AndAlso Not w.cfgCameraBusyInVideoGrabber), "the VisioClip preview did not start")
+        Assert.True(ServerTests.Settled(Function() w.IsVisioClipProxyOpen() AndAlso Not w.cfgCameraBusyInVideoGrabber), "the VisioClip preview did not start")
         Return w
     End Function
 
