@@ -12,6 +12,8 @@ dotnet build stubs/ConferenceServer/ConferenceServer.vbproj -nologo -v q -clp:Er
 bash stubs/Win32/build.sh "$out"
 port=${VA_PORT:-8765}
 sed -i "s|127.0.0.1:[0-9]*/|127.0.0.1:$port/|" "$out/VideoAssistance.exe.config"
+# The runtime under the program's name, so that the program's processes bear that name (PrevInstance).
+cp "$(readlink -f "$(command -v mono)")" "$out/VideoAssistance"
 export MONO_IOMAP=all
 export VA_STUB_USERS=${VA_STUB_USERS:-$root/stubs/users.txt}
 mono stubs/ConferenceServer/bin/Debug/net48/ConferenceServer.exe "$port" &
@@ -19,7 +21,7 @@ server=$!
 trap 'kill $server 2>/dev/null || true' EXIT
 cd "$out"
 if [ -n "${DISPLAY:-}" ]; then
-  mono VideoAssistance.exe "$@"
+  ./VideoAssistance VideoAssistance.exe "$@"
 else
-  xvfb-run -a -s "-screen 0 1280x1024x24" mono VideoAssistance.exe "$@"
+  xvfb-run -a -s "-screen 0 1280x1024x24" ./VideoAssistance VideoAssistance.exe "$@"
 fi

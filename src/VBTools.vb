@@ -4,7 +4,6 @@ Option Explicit On
 Imports System.Security.Permissions
 Imports System.IO
 Imports System.Runtime.InteropServices
-Imports System.Linq
 
 Module VBTools
 
@@ -331,32 +330,14 @@ Module VBTools
 
     Public Function PrevInstance() As Boolean
 
-        If OtherInstances().Length > 0 Then
+        ' The list includes the current process, so a count above 1 means another copy with the
+        ' same process name is running.
+        If System.Diagnostics.Process.GetProcessesByName(System.Diagnostics.Process.GetCurrentProcess.ProcessName).Length > 1 Then
             PrevInstance = True
         Else
             PrevInstance = False
         End If
 
-    End Function
-
-    ''' <summary>
-    ''' The other running processes of this program: those of the same process name. Under Mono a
-    ''' process bears the program's name only for itself (for the others, the runtime's), so there a
-    ''' process also counts when its command line runs this program file and has it loaded.
-    ''' </summary>
-    Public Function OtherInstances() As Process()
-        Dim current As Process = Process.GetCurrentProcess()
-        Dim program As String = System.Reflection.Assembly.GetExecutingAssembly().Location
-        Return Process.GetProcesses().Where(
-            Function(p)
-                Try
-                    Return p.Id <> current.Id AndAlso (p.ProcessName = current.ProcessName OrElse
-                        (File.Exists("/proc/" & p.Id & "/cmdline") AndAlso File.ReadAllText("/proc/" & p.Id & "/cmdline").Split(ChrW(0)).Skip(1).Any(Function(a) Path.GetFileName(a) = Path.GetFileName(program)) AndAlso
-                         File.ReadAllText("/proc/" & p.Id & "/maps").Contains(program)))
-                Catch
-                    Return False ' ended meanwhile
-                End Try
-            End Function).ToArray()
     End Function
 
     Public Sub SortListDescend(ByRef box As System.Windows.Forms.ListBox)

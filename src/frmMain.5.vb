@@ -58,8 +58,9 @@ Private Sub frmMain_Load(ByVal eventSender As System.Object, ByVal eventArgs As 
 
     'Si une application est déjà ouverte, l'active et quitte l'autre.
     If PrevInstance() Then
-        procs = OtherInstances()
-        AppActivate(procs(0).Id)
+        ' The other instance is looked up by this process's name.
+        procs = Process.GetProcessesByName(Process.GetCurrentProcess.ProcessName)
+        AppActivate(procs.First(Function(p) p.Id <> Process.GetCurrentProcess.Id).Id)
         'Permet de surseoir au déchargement de l'application en cours
         System.Windows.Forms.Application.DoEvents()
         ' Application.Exit returns to this handler, and the rest of Load is skipped. (Under Mono a

@@ -8,6 +8,7 @@ dotnet build tests/VideoAssistance.Tests/VideoAssistance.Tests.vbproj -nologo -v
 dotnet build stubs/ConferenceServer/ConferenceServer.vbproj -nologo -v q -clp:ErrorsOnly
 out=tests/VideoAssistance.Tests/bin/Debug/net48
 bash stubs/Win32/build.sh "$out"
+cp "$(readlink -f "$(command -v mono)")" "$out/VideoAssistance"
 port=${VA_TEST_PORT:-8765}
 sed -i "s|127.0.0.1:8765/|127.0.0.1:$port/|" "$out/VideoAssistance.Tests.dll.config"
 runner=$(dotnet nuget locals global-packages -l | sed 's/^global-packages: //')/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe

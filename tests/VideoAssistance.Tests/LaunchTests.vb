@@ -4,8 +4,8 @@ Imports System.Threading
 Imports Microsoft.Win32
 
 ''' <summary>
-''' Jobs 1 (a later launch) and 40 (a second start), with real processes: `mono VideoAssistance.exe`
-''' started from the test output folder with the run's HOME, whose registry holds the first launch
+''' Jobs 1 (a later launch) and 40 (a second start), with real processes: `VideoAssistance.exe`
+''' run as start.sh runs it, by the runtime under the program's name, from the test output folder with the run's HOME, whose registry holds the first launch
 ''' that TheProgram made. Their windows are read from the X server the tests run on.
 ''' </summary>
 Public Class LaunchTests
@@ -17,8 +17,7 @@ Public Class LaunchTests
     Private Shared Function Launch() As Process
         Dim w = TheProgram.Window()
         ' No instance of this program file may be running already (the last test's one has ended).
-        Assert.True(Poll(Function() VBTools.OtherInstances().Length = 0, 20),
-                    "running: " & String.Join(", ", VBTools.OtherInstances().Select(Function(p) p.Id & " " & File.ReadAllText("/proc/" & p.Id & "/cmdline").Replace(ChrW(0), " "))))
+        Assert.True(Poll(Function() Process.GetProcessesByName("VideoAssistance").Length = 0, 20), "an instance is still running")
         Dim media = Path.Combine(Path.GetTempPath(), "va-launch-" & System.Guid.NewGuid().ToString("N")) & "/"
         Directory.CreateDirectory(media)
         Ui.Run(Sub() w.SaveRegistryConfig())
@@ -26,7 +25,7 @@ Public Class LaunchTests
             k.SetValue("LastDirUsed", media)
             k.Flush()
         End Using
-        Return Process.Start(New ProcessStartInfo("mono", "VideoAssistance.exe") With {
+        Return Process.Start(New ProcessStartInfo(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "VideoAssistance"), "VideoAssistance.exe") With {
             .UseShellExecute = False, .WorkingDirectory = AppDomain.CurrentDomain.BaseDirectory})
     End Function
 
@@ -78,7 +77,7 @@ Public Class LaunchTests
                 x.FocusNothing()
                 Assert.NotEqual(main, x.FocusedTopLevel())
 
-                second = Process.Start(New ProcessStartInfo("mono", "VideoAssistance.exe") With {
+                second = Process.Start(New ProcessStartInfo(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "VideoAssistance"), "VideoAssistance.exe") With {
                     .UseShellExecute = False, .WorkingDirectory = AppDomain.CurrentDomain.BaseDirectory})
                 Assert.True(second.WaitForExit(60000), "the second instance did not quit")
                 Assert.Equal(main, x.FocusedTopLevel())

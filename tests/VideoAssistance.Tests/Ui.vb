@@ -22,6 +22,14 @@ Public Module Ui
             t.SetApartmentState(ApartmentState.STA)
             t.Start()
             Started.WaitOne()
+            ' Mono may hang unloading the test domain while the forms still paint: end them first.
+            AddHandler AppDomain.CurrentDomain.DomainUnload,
+                Sub() Marshaller.Invoke(Sub()
+                                            For Each f In Application.OpenForms.Cast(Of Form)().ToArray()
+                                                f.Hide()
+                                            Next
+                                            Application.ExitThread()
+                                        End Sub)
         End SyncLock
     End Sub
 
