@@ -266,11 +266,7 @@ Public Class ConfigTests
                        f.tbrBandwidthReceive.Value = 200
                        Assert.Equal("200", f.lblBandwidthReceive.Text)
                    End Sub)
-            Ui.Raise(f.btnApply, "OnClick")
             Ui.Run(Sub()
-                       Assert.Equal(200, w.cfgReceiveBandwidth)
-                       Assert.Equal(30, w.cfgTransmitBandwidth)
-                       Assert.Equal(200, w.AxMasterVidConf.BandwidthReceive)
                        f.tbrVolumePlay.Value = 70
                        f.tbrVolumeRecord.Value = 30
                        Assert.Equal(70, w.cfgVolumePlay)

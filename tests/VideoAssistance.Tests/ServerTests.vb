@@ -8,23 +8,6 @@ Imports System.Xml.Linq
 Public Class ServerTests
     Private Const Chair As String = "tec.martin@localhost"
 
-    ''' <summary>
-    ''' Waits until the condition holds with the UI thread at rest: not inside one of the program's
-    ''' DoEvents or a modal window's loop, where the next action would run in the middle of the last.
-    ''' </summary>
-    Friend Shared Function Settled(condition As Func(Of Boolean)) As Boolean
-        Return Ui.WaitFor(Function() condition() AndAlso
-                              New StackTrace().GetFrames().Count(Function(f) f.GetMethod().Name = "RunLoop" OrElse f.GetMethod().Name = "DoEvents") = 1)
-    End Function
-
-    ''' <summary>Not logged on, Local tab (where the preview runs).</summary>
-    Friend Shared Sub LogOff(w As frmMain)
-        Ui.Run(Sub() w.AxMasterVidConf.Logoff())
-        Assert.True(Settled(Function() w.VidConfState = 0))
-        Ui.Run(Sub() w.TabMode.SelectedTab = w.TabModeLocal)
-        Assert.True(Settled(Function() Not w.cfgCameraBusyInVideoGrabber))
-    End Sub
-
     ''' <summary>Selects the Assistance tab with logon by certificate and the card holding these certificates.</summary>
     Private Shared Sub SelectAssistanceWithCard(w As frmMain, certificates As String, Optional modal As Boolean = False)
         Environment.SetEnvironmentVariable("VA_STUB_CARD_CERTS", certificates)

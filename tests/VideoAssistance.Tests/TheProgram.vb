@@ -1,3 +1,4 @@
+Imports System.Diagnostics
 ''' <summary>
 ''' The program, started once for all tests as frmMain.Main starts it, on the UI thread of
 ''' <see cref="Ui"/>. The run begins with an empty registry, so this is a first launch: the test
@@ -23,6 +24,23 @@ Public Module TheProgram
             Return Started
         End SyncLock
     End Function
+
+    ''' <summary>
+    ''' Waits until the condition holds with the UI thread at rest: not inside one of the program's
+    ''' DoEvents or a modal window's loop, where the next action would run in the middle of the last.
+    ''' </summary>
+    Public Function Settled(condition As Func(Of Boolean)) As Boolean
+        Return Ui.WaitFor(Function() condition() AndAlso
+                              New StackTrace().GetFrames().Count(Function(f) f.GetMethod().Name = "RunLoop" OrElse f.GetMethod().Name = "DoEvents") = 1)
+    End Function
+
+    ''' <summary>Not logged on, Local tab (where the preview runs).</summary>
+    Public Sub LogOff(w As frmMain)
+        Ui.Run(Sub() w.AxMasterVidConf.Logoff())
+        Assert.True(Settled(Function() w.VidConfState = 0))
+        Ui.Run(Sub() w.TabMode.SelectedTab = w.TabModeLocal)
+        Assert.True(Settled(Function() Not w.cfgCameraBusyInVideoGrabber))
+    End Sub
 
     ''' <summary>The media folder the program shows, as a path this machine opens.</summary>
     Public Function MediaDir() As String

@@ -7,9 +7,9 @@ Public Class VisioClipTests
     ''' <summary>Local tab, preview of the VisioClip proxy camera running.</summary>
     Private Shared Function PreviewTheVisioClip() As frmMain
         Dim w = TheProgram.Window()
-        ServerTests.LogOff(w)
+        TheProgram.LogOff(w)
         If Not Ui.Run(Function() VBTools.IsState(w.VideoGrabberState, 1)) Then Ui.Raise(w.btnStartPreview, "OnClick")
-        Assert.True(ServerTests.Settled(Function() w.IsVisioClipProxyOpen() AndAlso Not w.cfgCameraBusyInVideoGrabber), "the VisioClip preview did not start")
+        Assert.True(TheProgram.Settled(Function() w.IsVisioClipProxyOpen() AndAlso Not w.cfgCameraBusyInVideoGrabber), "the VisioClip preview did not start")
         Return w
     End Function
 
