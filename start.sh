@@ -12,13 +12,18 @@ dotnet build stubs/ConferenceServer/ConferenceServer.vbproj -nologo -v q -clp:Er
 bash stubs/Win32/build.sh "$out"
 port=${VA_PORT:-8765}
 sed -i "s|127.0.0.1:[0-9]*/|127.0.0.1:$port/|" "$out/VideoAssistance.exe.config"
-# The runtime under the program's name, so that the program's processes bear that name (PrevInstance).
-cp "$(readlink -f "$(command -v mono)")" "$out/VideoAssistance"
+# The runtime under the program's name, so that the program's processes bear that name (PrevInstance);
+# a copy already in place may be running (a second start), so it is kept as it is.
+runtime=$(readlink -f "$(command -v mono)")
+cmp -s "$runtime" "$out/VideoAssistance" || cp "$runtime" "$out/VideoAssistance"
 export MONO_IOMAP=all
 export VA_STUB_USERS=${VA_STUB_USERS:-$root/stubs/users.txt}
-mono stubs/ConferenceServer/bin/Debug/net48/ConferenceServer.exe "$port" &
-server=$!
-trap 'kill $server 2>/dev/null || true' EXIT
+# A server already listening on the port (a first start's) serves this start too.
+if ! (exec 3<>"/dev/tcp/127.0.0.1/$port") 2>/dev/null; then
+  mono stubs/ConferenceServer/bin/Debug/net48/ConferenceServer.exe "$port" &
+  server=$!
+  trap 'kill $server 2>/dev/null || true' EXIT
+fi
 cd "$out"
 if [ -n "${DISPLAY:-}" ]; then
   ./VideoAssistance VideoAssistance.exe "$@"
