@@ -109,6 +109,10 @@ Public Class AssistanceTests
 
     <Fact>
     Public Sub Job34_CameraControlsGoOverTheDataChannelAndReceivedOnesApply()
+        ' Manual focus on this side first: the local autofocus timer (on by default, or left on by the
+        ' VisioClip tests) would write this side's own lens position into the remote focus slider.
+        Ui.Run(Sub() w.cfgAutoFocus = True)
+        Ui.Raise(w.btnFocus, "OnClick")
         CallCotech()
         Remote("data cfgRemoteVisioClipCameraDevicePlugged=1", "data cfgAutoFocus=0", "data cfgRemoteBrightness=80",
                "data cfgFocusPosition=30000", "data cfgRemoteTransmitBandwidth=300")
