@@ -256,8 +256,9 @@ Partial Public Class frmConfig
         Me.FolderBrowserDialog1.SelectedPath = System.Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments)
         Me.FolderBrowserDialog1.RootFolder = Environment.SpecialFolder.MyComputer
 
-        FolderBrowserDialog1.ShowDialog()
-        NewDir = FolderBrowserDialog1.SelectedPath
+        If FolderBrowserDialog1.ShowDialog() = DialogResult.OK Then
+            NewDir = FolderBrowserDialog1.SelectedPath
+        End If
         If NewDir <> "" Then
             If Not FolderBrowserDialog1.SelectedPath.EndsWith("\") Then
                 NewDir = NewDir & "\"
@@ -362,7 +363,7 @@ Partial Public Class frmConfig
         Next loopC
 
         'Conf
-        If txtIPN.Text.IndexOf("@") < 0 Then
+        If txtIPN.Text <> "" And txtIPN.Text.IndexOf("@") < 0 Then
             txtIPN.Text = txtIPN.Text & "@jalberex.com"
         End If
         frmMain.DefInstance.cfgIPN = (txtIPN.Text)

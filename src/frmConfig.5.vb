@@ -102,6 +102,11 @@ Partial Public Class frmConfig
                 strmWriter.WriteLine()
                 strmWriter.Close()
             Catch
+                ' Closes the file even when the buffered text cannot be written out.
+                Try
+                    strmWriter.Dispose()
+                Catch
+                End Try
                 MessageBox.Show("Error writing file")
                 Exit Sub
             End Try
