@@ -10,7 +10,7 @@ Module VBTools
 
 #Region "Api - Windows"
 
-    Public Declare Function SetFocus Lib "user32" (ByVal hwnd As Long) As Long
+    Public Declare Function SetFocus Lib "user32" (ByVal hwnd As IntPtr) As IntPtr
 
 #End Region
 
@@ -106,7 +106,7 @@ Module VBTools
         Dim yExt As Integer
     End Structure
 
-    Private Declare Function GetDiskFreeSpaceEx Lib "kernel32" Alias "GetDiskFreeSpaceExA" (ByVal lpDirectoryName As String, ByRef lpFreeBytesAvailableToCaller As Long, ByRef lpTotalNumberOfBytes As Long, ByRef lpTotalNumberOfFreeBytes As Long) As Long
+    Private Declare Function GetDiskFreeSpaceEx Lib "kernel32" Alias "GetDiskFreeSpaceExA" (ByVal lpDirectoryName As String, ByRef lpFreeBytesAvailableToCaller As Long, ByRef lpTotalNumberOfBytes As Long, ByRef lpTotalNumberOfFreeBytes As Long) As Integer
 
     Public Function AddLog(ByRef Line As String)
         Dim CurrentDate As DateTime = System.DateTime.Now
@@ -118,7 +118,7 @@ Module VBTools
     End Function
 
     Public Function FreeDiskSpace(ByVal Drive As String) As Integer
-        Dim lResult As Long
+        Dim lResult As Integer
         Dim BytesAvailableToCaller As Long, nTotalNumberOfBytes As Long, TotalNumberOfFreeBytes As Long
 
         lResult = GetDiskFreeSpaceEx(Drive, BytesAvailableToCaller, nTotalNumberOfBytes, TotalNumberOfFreeBytes)
@@ -365,7 +365,9 @@ Module VBTools
             ' A missing value reads as Nothing. With Option Strict Off, Nothing equals "", so a
             ' missing value also counts as a first launch. A value of "1" falls through and
             ' returns the default False.
-            If regKey.GetValue("FirstTime") = "" Then
+            Dim FirstTime As Object = regKey.GetValue("FirstTime")
+            regKey.Close()
+            If FirstTime = "" Then
                 Return True
             End If
         Else
@@ -377,7 +379,7 @@ Module VBTools
     Public Sub SetFirstTimeLaunch(ByVal FT As Boolean)
         ' The key is created first because OpenSubKey returns Nothing for a missing key. SetValue
         ' would then fail. An empty value marks a first launch and "1" marks a later one.
-        Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\Jalberex\VideoAssistance") ' make sure that the key exists
+        Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\Jalberex\VideoAssistance").Close() ' make sure that the key exists
         Dim regKey As Microsoft.Win32.RegistryKey
         regKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Jalberex\VideoAssistance", True)
         If FT Then
@@ -385,6 +387,7 @@ Module VBTools
         Else
             regKey.SetValue("FirstTime", "1")
         End If
+        regKey.Close()
     End Sub
 
     Public Function GetLocalizedString(ByVal Label As String) As String
@@ -500,8 +503,8 @@ Module VBTools
     End Sub
 
     ''' <summary>
-    ''' Low-level keyboard hook. Only HC_ACTION codes are acted on. Every call, handled or not, is
-    ''' passed on through CallNextHookEx, so no key is swallowed here.
+    ''' Low-level keyboard hook. Only HC_ACTION codes are acted on, Print Screen on its release.
+    ''' Every call, handled or not, is passed on through CallNextHookEx, so no key is swallowed here.
     ''' </summary>
     Public Function KeyboardCallback(ByVal Code As Integer, ByVal wParam As Integer, ByRef lParam As KBDLLHOOKSTRUCT) As Integer
         Dim CurrentDate As DateTime
@@ -509,7 +512,7 @@ Module VBTools
         Dim fr As Boolean
         Const PRINTSCREEN As Integer = &H2C
         If Code = HC_ACTION Then
-            If lParam.vkCode = PRINTSCREEN Then
+            If lParam.vkCode = PRINTSCREEN AndAlso (lParam.flags And LLKHF_UP) <> 0 Then
 
                 fr = frmMain.DefInstance.ShowEnterVehiculeID
                 If Not fr Then
@@ -539,7 +542,7 @@ Module VBTools
                         ' GetVehiculeIDFromFileName depends on this layout. StoragePath is used as
                         ' is, so it must already end with a path separator.
                         CameraPicPath = frmMain.DefInstance.AxVideoGrabberNET1.StoragePath & String.Format("{0:yyyyMMdd-HHmmss}", CurrentDate) & "-" & frmMain.DefInstance.comboIdCar.Text & ".jpg"
-                        VBTools.SaveClipboardToFile(CameraPicPath)
+                        Result = VBTools.SaveClipboardToFile(CameraPicPath)
 
                         AddLog("[VIDCONF] Screenshot : " & CameraPicPath & " / Result : " & Result)
                         frmMain.DefInstance.tmrRefreshFileList.Enabled = True
@@ -569,7 +572,7 @@ Module VBTools
     Public Declare Function UnhookWindowsHookEx Lib "user32" (ByVal hHook As Integer) As Integer
     Public Declare Function SetWindowsHookEx Lib "user32" Alias "SetWindowsHookExA" (ByVal idHook As Integer, ByVal lpfn As KeyboardHookDelegate, ByVal hmod As Integer, ByVal dwThreadId As Integer) As Integer
     Private Declare Function GetAsyncKeyState Lib "user32" (ByVal vKey As Integer) As Integer
-    Private Declare Function CallNextHookEx Lib "user32" (ByVal hHook As Integer, ByVal nCode As Integer, ByVal wParam As Integer, ByVal lParam As KBDLLHOOKSTRUCT) As Integer
+    Private Declare Function CallNextHookEx Lib "user32" (ByVal hHook As Integer, ByVal nCode As Integer, ByVal wParam As Integer, ByRef lParam As KBDLLHOOKSTRUCT) As Integer
 
     Public Delegate Function KeyboardHookDelegate(ByVal Code As Integer, ByVal wParam As Integer, ByRef lParam As KBDLLHOOKSTRUCT) As Integer
 
@@ -607,6 +610,7 @@ Module VBTools
                     Dim saveImage As System.Drawing.Bitmap = CType(iData.GetData( _
                           GetType(System.Drawing.Bitmap)), System.Drawing.Bitmap)
                     saveImage.Save(theFile.Replace("\", Path.DirectorySeparatorChar), System.Drawing.Imaging.ImageFormat.Jpeg)
+                    saveImage.Dispose()
                     ' Passing True plays the sound synchronously, so the call returns only after
                     ' playback.
                     VBTools.Sound.PlayWaveResource("snapshot.wav", True)
@@ -716,6 +720,9 @@ Module VBTools
 
                         End Select
 
+                    Case Else
+                        VBWinVer = "Windows NT " & OSInfo.dwMajorVersion & "." & OSInfo.dwMinorVersion & " " & OSInfo.szCSDVersion
+
                 End Select
 
             Case Else
@@ -758,6 +765,8 @@ Module VBTools
             End Try
         End Sub
 
+        Private Shared PlayingBuffer As GCHandle
+
         Shared Sub PlayWaveResource(ByVal WaveResourceName As String, Optional ByVal Sync As Boolean = False)
             Dim RootName As String = System.Reflection.Assembly.GetExecutingAssembly.GetName.Name.ToString
             Dim WavStream As IO.Stream = System.Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream(RootName & "." & WaveResourceName)
@@ -767,11 +776,17 @@ Module VBTools
             Dim Buffer((WavStream.Length - 1) + 1) As Byte
 
             WavStream.Read(Buffer, 0, WavStream.Length)
+            WavStream.Close()
             If Sync Then
                 ' Without SND_ASYNC, PlaySound blocks until the sound finishes.
                 PlaySound(Buffer, 0, SND_MEMORY)
             Else
+                ' Played on after the call returns: the sound stays pinned until the next one
+                ' replaces it.
+                Dim Previous As GCHandle = PlayingBuffer
+                PlayingBuffer = GCHandle.Alloc(Buffer, GCHandleType.Pinned)
                 PlaySound(Buffer, 0, SND_MEMORY Or SND_ASYNC)
+                If Previous.IsAllocated Then Previous.Free()
             End If
             Application.DoEvents()
         End Sub
@@ -783,7 +798,7 @@ Module VBTools
 #End Region
 
 #Region "Cursor"
-    Public Declare Function ShowCursor Lib "user32" (ByVal bShow As Long) As Long
+    Public Declare Function ShowCursor Lib "user32" (ByVal bShow As Integer) As Integer
 #End Region
 
     Public Declare Sub mouse_event Lib "user32.dll" (ByVal dwFlags As Integer, ByVal dx As Integer, ByVal dy As Integer, ByVal cButtons As Integer, ByVal dwExtraInfo As Integer)

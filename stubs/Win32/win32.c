@@ -102,7 +102,7 @@ int SetPixel(int hdc, int x, int y, int color)
 }
 
 /* ---- kernel32 ---- */
-int64_t GetDiskFreeSpaceExA(const char *dir, int64_t *availToCaller, int64_t *total, int64_t *totalFree)
+int GetDiskFreeSpaceExA(const char *dir, int64_t *availToCaller, int64_t *total, int64_t *totalFree)
 {
     char path[4096];
     struct statvfs s;
@@ -153,13 +153,13 @@ int UnhookWindowsHookEx(int handle)
 
 /* No keyboard events are fed to hooks on this machine, so no other hook acts on the event. */
 typedef struct { int vkCode, scanCode, flags, time, dwExtraInfo; } KBDLLHOOKSTRUCT;
-int CallNextHookEx(int handle, int code, int wParam, KBDLLHOOKSTRUCT lParam) { return 0; }
+int CallNextHookEx(int handle, int code, int wParam, KBDLLHOOKSTRUCT *lParam) { return 0; }
 
 /* No key is down: there is no keyboard whose state Windows would track. */
 int GetAsyncKeyState(int vKey) { return 0; }
 
-static int64_t cursorCount;
-int64_t ShowCursor(int64_t show) { return show ? ++cursorCount : --cursorCount; }
+static int cursorCount;
+int ShowCursor(int show) { return show ? ++cursorCount : --cursorCount; }
 
 /* No mouse to move. */
 void mouse_event(int flags, int dx, int dy, int buttons, int extraInfo) { }

@@ -9,14 +9,17 @@ Public Class HousekeepingTests
         LocalModeTests.Finish()
     End Sub
 
-    Private Const VK_SNAPSHOT As Integer = &H2C, WM_KEYDOWN As Integer = &H100
+    Private Const VK_SNAPSHOT As Integer = &H2C, WM_KEYDOWN As Integer = &H100, WM_KEYUP As Integer = &H101, LLKHF_UP As Integer = &H80
 
-    ''' <summary>The program's keyboard hook called as Windows calls it for a Print Screen key press.</summary>
+    ''' <summary>The program's keyboard hook called as Windows calls it for a Print Screen key press and release.</summary>
     Private Shared Sub PressPrintScreen(picture As Bitmap)
         Ui.Run(Sub()
                    Clipboard.SetDataObject(New DataObject(picture), True)
                    VBTools.KeyboardCallback(0, WM_KEYDOWN, New VBTools.KBDLLHOOKSTRUCT With {.vkCode = VK_SNAPSHOT})
                End Sub)
+        ' One key stroke is acted on once, at its release: the press leaves the clipboard as it is.
+        Assert.True(ClipboardHasPicture())
+        Ui.Run(Sub() VBTools.KeyboardCallback(0, WM_KEYUP, New VBTools.KBDLLHOOKSTRUCT With {.vkCode = VK_SNAPSHOT, .flags = LLKHF_UP}))
     End Sub
 
     Private Shared Function ClipboardHasPicture() As Boolean
@@ -118,6 +121,13 @@ Public Class HousekeepingTests
                        Assert.False(w.cfgAllowRecord)
                        Assert.False(w.btnRecordPhoto.Visible OrElse w.btnRecordVideo.Visible)
                    End Sub)
+            ' Yes opens the settings' folder browser, past the Advanced tab's password prompt:
+            ' Cancel there changes no folder, so no second warning comes.
+            Ui.ClearDialogs()
+            Ui.Answer("Yes", "Cancel", "Cancel")
+            Ui.Run(Sub() w.CheckAvailableDiskSpace())
+            Ui.Run(Sub() Application.OpenForms.OfType(Of frmConfig)().Single().Close())
+            Assert.Single(Ui.Dialogs, Function(d) d.Contains(w.RMStrings.GetString("msgNotEnoughDiskSpace_Title")))
         Finally
             Ui.Run(Sub()
                        w.cfgMinFreeDisk = minimum
