@@ -21,7 +21,7 @@ Public Class frmDesktopSharing
     End Sub
 
     ''' <summary>
-    ''' Filled by the start handler. The stop handler reads Item(0) and expects this to be set.
+    ''' Filled by the start handler. The stop handler stops the Desktop objects it holds, if any.
     ''' </summary>
     Friend SharableObjects As VidConfWrapLib.ISharableObjects
 
@@ -48,7 +48,7 @@ Public Class frmDesktopSharing
 
         retCode = CType(DefInstance.appSharingIF, VidConfWrapLib.IApplicationSharing).GetSharableObjects(SharableObjects)
         ' If nothing can be shared, it returns before video is muted or the peer is told anything.
-        If SharableObjects.Item(0) Is Nothing = True OrElse SharableObjects.Count <= 0 Then
+        If SharableObjects Is Nothing OrElse SharableObjects.Count <= 0 OrElse SharableObjects.Item(0) Is Nothing Then
             Exit Sub
         End If
 
@@ -88,7 +88,13 @@ Public Class frmDesktopSharing
         ' If presentation was started - stop sharing. This call closes the embedded Application Sharing
         ' viewer form first and requests the user if he agree to cease Desktop Sharing.
         '----------------------------
-        SharableObjects.Item(0).Share(False)
+        If Not SharableObjects Is Nothing Then
+            For i As Integer = 0 To SharableObjects.Count - 1
+                If SharableObjects.Item(i).ObjectType = VidConfWrapLib.tagESharableObjectType.eDesktop Then
+                    SharableObjects.Item(i).Share(False)
+                End If
+            Next
+        End If
         Me.Hide()
 
         ' WARNING!!!

@@ -195,6 +195,17 @@ Public Class AssistanceTests
                    Assert.False(InState(32))
                    Assert.True(w.btnShareDesktop.Visible)
                End Sub)
+        ' Without the sharing interface the bar shares nothing, and Stop still closes it.
+        Dim sharing = Ui.Run(Function() w.appSharingIF)
+        Try
+            Ui.Run(Sub() w.appSharingIF = Nothing)
+            Ui.Raise(w.btnShareDesktop, "OnClick")
+            Dim idle = Ui.OpenForm(Of frmDesktopSharing)()
+            Ui.Raise(idle.btnStopDesktopSharing, "OnClick")
+            Assert.True(Ui.WaitFor(Function() Not idle.Visible AndAlso w.btnShareDesktop.Visible))
+        Finally
+            Ui.Run(Sub() w.appSharingIF = sharing)
+        End Try
         ' On the Techliner's side the peer's shared desktop shows while it is shared.
         CallCotech()
         Remote("data SharingDesktop=1")
