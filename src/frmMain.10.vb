@@ -33,7 +33,9 @@ Partial Public Class frmMain
                     AddLog("[VisioClip] Trying to install Driver...")
                     Dim p As Process = Process.Start(Application.StartupPath & "\VisioClip Drivers\installer.exe", "driver")
                     p.WaitForExit()
-                    If p.ExitCode = 0 Then
+                    Dim ExitCode As Integer = p.ExitCode
+                    p.Dispose()
+                    If ExitCode = 0 Then
                         Try
                             nvsi_status = nvsi.SILState
                         Catch
@@ -47,7 +49,7 @@ Partial Public Class frmMain
                 ' refreshed nvsi_status is stored but not dispatched again.
                 cfgVisioClipDriverInstalled = False
                 cfgVisioClipCameraProxyDeviceNumber = -1
-            Case -2
+            Case -2, -5
                 cfgVisioClipCameraDevicePlugged = False
                 AddLog("[VisioClip] [Warning] VisioClip camera not plugged !")
             Case -1

@@ -62,17 +62,17 @@ Partial Public Class frmMain
         If TabMode.SelectedTab Is TabModeLocal And (Not (IsState(Me.VidConfState, 4, VidConfState_InConference))) Then
             If IsState(VideoGrabberState, 2) Then
                 Me.stpVideoStatus.Text = RMStrings.GetString("msgStPictureDisplay")             ' Displaying archived picture
-            ElseIf IsState(VideoGrabberState, 4) Then
+            ElseIf IsState(VideoGrabberState, 4) And Not IsState(VideoGrabberState, 16) Then
                 Me.stpVideoStatus.Text = RMStrings.GetString("msgStPlayerRunning")
                 Me.ToolTip1.SetToolTip(btnShowMedia, "Faire un arrêt sur image")
             ElseIf IsState(VideoGrabberState, 8) Then
                 Me.stpVideoStatus.Text = RMStrings.GetString("msgStRecorderRunning")            ' audio/video recording in progress
                 Me.stpFileInfo.Text = RMStrings.GetString("msgStClickStop")
-            ElseIf IsState(VideoGrabberState, 4, 16) Then
+            ElseIf IsState(VideoGrabberState, 4) And IsState(VideoGrabberState, 16) Then
                 Me.stpVideoStatus.Text = RMStrings.GetString("msgStPlayerPaused")
                 Me.ToolTip1.SetToolTip(btnShowMedia, RMStrings.GetString("ToolTipResumePlayer"))
                 Me.stpFileInfo.Text = RMStrings.GetString("msgStPressEnter")
-            ElseIf IsState(VideoGrabberState, 1) Then
+            ElseIf IsState(VideoGrabberState, 1) And Not IsState(VideoGrabberState, 16) Then
                 Me.stpVideoStatus.Text = RMStrings.GetString("msgStCameraPreview")
                 Me.stpFileInfo.Text = ""
                 Me.ToolTip1.SetToolTip(btnShowMedia, RMStrings.GetString("ToolTipStillPicture"))
@@ -333,6 +333,7 @@ Partial Public Class frmMain
                             ' This exception can occur when a .jpg file exists
                             ' but containing corrupted data
                             ' Note that in any case this file is unusuable
+                            If Not fs Is Nothing Then fs.Close()
                             Try
                                 If File.Exists(fili.FullName) Then
                                     File.Delete(fili.FullName)

@@ -172,6 +172,7 @@ Partial Public Class frmMain
 
 
             LastVidconfOCXVersion = RK.GetValue("LastVidconfOCXVersion")
+            RK.Close()
 
         End If
 
@@ -190,7 +191,7 @@ Partial Public Class frmMain
         maxcpt = 0
 
         Dim RK As RegistryKey
-        RK = Registry.CurrentUser.OpenSubKey("Software\Jalberex\VideoAssistance", True)
+        RK = Registry.CurrentUser.CreateSubKey("Software\Jalberex\VideoAssistance")
 
         maxcpt = LastMediaDirs.Length - 1
         If maxcpt > 19 Then
@@ -264,6 +265,7 @@ Partial Public Class frmMain
         RK.SetValue("cfgLangageConfig", cfgLangageConfig)
         RK.SetValue("LastVidconfOCXVersion", VidconfOCXVersion)
         RK.SetValue("VARelease", cfgVARelease)
+        RK.Close()
 
     End Sub
 
@@ -280,6 +282,7 @@ Partial Public Class frmMain
         RK = Registry.CurrentUser.OpenSubKey("Software\Jalberex\VideoAssistance", False)
         If Not RK Is Nothing Then
             cfgLangageConfig = RK.GetValue("cfgLangageConfig")
+            RK.Close()
         Else
             cfgLangageConfig = ""
         End If
@@ -427,10 +430,11 @@ Partial Public Class frmMain
     Private Sub CreateVidsoftKeys()
         Dim RK As RegistryKey
         Try
-            RK = Registry.CurrentUser.CreateSubKey("Software\VidSoft\VidConference\externalconfig\" & AxMasterVidConf.ConfigurationRegistrySubKey & "\Configuration")
+            Registry.CurrentUser.CreateSubKey("Software\VidSoft\VidConference\externalconfig\" & AxMasterVidConf.ConfigurationRegistrySubKey & "\Configuration").Close()
             RK = Registry.CurrentUser.OpenSubKey("Software\VidSoft\VidConference\externalconfig\" & AxMasterVidConf.ConfigurationRegistrySubKey & "\Configuration", True)
 
             RK.SetValue("ShowAllDsVcap", 0)
+            RK.Close()
         Catch
         End Try
     End Sub

@@ -237,7 +237,7 @@ Private Sub frmMain_Load(ByVal eventSender As System.Object, ByVal eventArgs As 
         ' Only the Else branch calls FollowMainFormLoading. On this path Load ends with FormLoaded
         ' still False and the main form hidden.
         Splash.Hide()
-        MsgBox (rmstrings.GetString("msgFirstLaunch"), VidConfState_DialingOut)
+        MsgBox (rmstrings.GetString("msgFirstLaunch"), MsgBoxStyle.Information)
         OptimizationForm = New frmOptimization
         OptimizationForm.ShowDialog
     else 
@@ -813,6 +813,7 @@ Private Sub btnRecordPhoto_Click(ByVal sender As System.Object, ByVal e As Syste
         Else
             ' In this branch cfgIdCar was empty when saved, so the combo goes back to empty.
             comboIdCar.Text = cfgIdCar
+            System.IO.File.Delete(strTempPhoto)
             Sound.PlayWaveResource("bonk.wav", True)
 
             MsgBox(rmstrings.GetString("msgVehiculeIDCannotBeEmpty"),MsgBoxStyle.Exclamation)

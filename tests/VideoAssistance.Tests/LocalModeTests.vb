@@ -155,14 +155,13 @@ Public Class LocalModeTests
         Ui.Raise(w.btnRecordVideo, "OnClick")
         Ui.Run(Sub() Assert.Equal(1, w.AxVideoGrabberNET1.CurrentState))
 
-        ' A photo whose ID prompt gets no answer is not kept under a name; its temp~ file waits for the next start.
+        ' A photo whose ID prompt gets no answer is not kept, under a name or as its temp~ file.
         Ui.ClearDialogs()
         Ui.Answer("Cancel", "OK")
         Ui.Raise(w.btnRecordPhoto, "OnClick")
         Assert.True(Ui.DialogShown(w.RMStrings.GetString("msgVehiculeIDCannotBeEmpty")))
         Assert.Empty(Directory.GetFiles(TheProgram.MediaDir(), "*-.jpg"))
-        Dim temp = Assert.Single(Directory.GetFiles(TheProgram.MediaDir(), "*-temp~.jpg"))
-        File.Delete(temp)
+        Assert.Empty(Directory.GetFiles(TheProgram.MediaDir(), "*-temp~.jpg"))
     End Sub
 
     <Fact>

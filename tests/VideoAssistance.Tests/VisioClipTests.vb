@@ -75,4 +75,23 @@ Public Class VisioClipTests
         Ui.Raise(w.btnInfinity, "OnClick")
         Assert.True(Ui.Run(Function() w.tbrFocus.Value) >= before)
     End Sub
+
+    <Fact>
+    Public Sub WithoutItsDriverTheVisioClipCountsAsUnplugged()
+        Dim w = TheProgram.Window()
+        Dim driver = Ui.Run(Function() w.nvsi)
+        Try
+            Ui.Run(Sub()
+                       w.nvsi = Nothing
+                       w.RefreshVideoDevices()
+                       Assert.False(w.cfgVisioClipCameraDevicePlugged)
+                   End Sub)
+        Finally
+            Ui.Run(Sub()
+                       w.nvsi = driver
+                       w.RefreshVideoDevices()
+                   End Sub)
+        End Try
+        Assert.True(Ui.Run(Function() w.cfgVisioClipCameraDevicePlugged))
+    End Sub
 End Class
