@@ -122,11 +122,15 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub ConfAddParticipant(ByVal UserID As String)
-        ' The array must already exist, since UBound on Nothing throws. The new id goes after
-        ' every existing slot, so loops that stop at the first empty string reach it only when no
-        ' empty slot comes before it.
-        ReDim Preserve ConferenceParticipants(UBound(ConferenceParticipants) + 1)
-        ConferenceParticipants(UBound(ConferenceParticipants)) = UserID
+        ' The array must already exist, since UBound on Nothing throws. The new id takes the first
+        ' empty slot, where loops that stop at the first empty string reach it; with none left, it
+        ' goes in a new last slot.
+        Dim TheI As Integer = Array.IndexOf(ConferenceParticipants, "")
+        If TheI = -1 Then
+            ReDim Preserve ConferenceParticipants(UBound(ConferenceParticipants) + 1)
+            TheI = UBound(ConferenceParticipants)
+        End If
+        ConferenceParticipants(TheI) = UserID
     End Sub
    
     Private Sub StartConference()
@@ -467,7 +471,9 @@ Partial Public Class frmMain
         comboCallId4.Items.Clear()
         comboCallId5.Items.Clear()
         ' GetValue returns Nothing for a missing value, which VB compares equal to "". The loop
-        ' therefore ends at the first missing or empty LastCallId entry.
+        ' therefore ends at the first missing or empty LastCallId entry, and reads none without
+        ' the key.
+        If key Is Nothing Then tmpstr = ""
         Do While tmpstr <> ""
             tmpstr = key.GetValue("LastCallId" & CStr(TheI))
 
@@ -488,6 +494,7 @@ Partial Public Class frmMain
             TheI = TheI + 1
 
         Loop
+        If Not key Is Nothing Then key.Close()
 
         'Init Participant 1
         comboCallId.Text = RMStrings.GetString("frmMain.comboCallId.Text") & "..."

@@ -586,6 +586,7 @@ Partial Public Class frmMain
                         'Sauvegarder l'image.
                         img = Image.FromStream(fs)
                         img.Save(imgPhotoFileName.Replace("\", System.IO.Path.DirectorySeparatorChar), Imaging.ImageFormat.Jpeg)
+                        img.Dispose()
 
                     Catch ex As Exception
 
@@ -613,6 +614,7 @@ Partial Public Class frmMain
                     MsgBox((RMStrings.GetString("msgVehiculeIDCannotBeEmpty")), MsgBoxStyle.Exclamation)
 
                 End If
+                fs.Close()
 
             Else
 

@@ -164,13 +164,13 @@ Partial Public Class frmMain
 	End Sub
 	
 	Private Sub AxVideoGrabberNET1_OnResize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AxVideoGrabberNET1.OnResize
-		Dim newWidth As Short
-		Dim newHeight As Short
+		Dim newWidth As Integer
+		Dim newHeight As Integer
 		
 		' Sizes here are in twips. The 30/60 margins leave room for borders and the status bar.
 		' The window only ever grows, and only when both dimensions exceed the current size.
-		newWidth = AxVideoGrabberNET1.Left + AxVideoGrabberNET1.Width + 30
-		newHeight = AxVideoGrabberNET1.Top + AxVideoGrabberNET1.Height + 60
+		newWidth = VB6.PixelsToTwipsX(AxVideoGrabberNET1.Left + AxVideoGrabberNET1.Width) + 30
+		newHeight = VB6.PixelsToTwipsY(AxVideoGrabberNET1.Top + AxVideoGrabberNET1.Height) + 60
 		
 		If newWidth < StartupWidth Then
 			newWidth = StartupWidth
@@ -247,7 +247,7 @@ Partial Public Class frmMain
 				If Array.IndexOf(ConferenceParticipants, cfgIPN) > -1 Then
 					If Array.IndexOf(ConferenceParticipants, cfgIPN) < Array.IndexOf(ConferenceParticipants, "") - 1 Then
 						Array.Copy(ConferenceParticipants, Array.IndexOf(ConferenceParticipants, cfgIPN) + 1, ConferenceParticipants, Array.IndexOf(ConferenceParticipants, cfgIPN), UBound(ConferenceParticipants) - Array.IndexOf(ConferenceParticipants, cfgIPN))
-						ConferenceParticipants(Array.IndexOf(ConferenceParticipants, "") - 1) = ""
+						ConferenceParticipants(UBound(ConferenceParticipants)) = ""
 					Else
 						Array.Copy(ConferenceParticipants, Array.IndexOf(ConferenceParticipants, cfgIPN) + 1, ConferenceParticipants, Array.IndexOf(ConferenceParticipants, cfgIPN), UBound(ConferenceParticipants) - Array.IndexOf(ConferenceParticipants, cfgIPN))
 					End If
@@ -276,17 +276,17 @@ Partial Public Class frmMain
 		' passes. Version must contain a space; otherwise IndexOf returns -1 and Substring throws.
 		Dim VidconfOCXVersion As String = buffer.Substring(0, spaceIndexOf)
 		
-		' This compares the two versions as text, character by character, not part by part as
-		' numbers.
-		Dim bIsOcxVersionOk As Boolean = VidconfOCXVersion >= cfgMinVidConfVersion
+		' The versions are compared part by part as numbers, so 3.10 comes after 3.9.
+		Dim bIsOcxVersionOk As Boolean = New Version(VidconfOCXVersion) >= New Version(cfgMinVidConfVersion)
 		If bIsOcxVersionOk Then
 			Call AddLog("[VIDCONF] Correct OCXVersion found: " & VidconfOCXVersion)
 			isVidConfVersionOK = 1
 			Me.VidconfOCXVersion = VidconfOCXVersion
 		Else
 			Call AddLog("[VIDCONF] Wrong OCXVersion found: " & VidconfOCXVersion)
-			MsgBox("VideoAssistance requires a version greater than " & cfgMinVidConfVersion & " of the VidConference ActiveX control is not installed." & ControlChars.Cr & "" & ControlChars.Cr & "Would you like to download the proper version now ?", VidConfState_DialingOut, "OCXVersion found: " & VidconfOCXVersion)
-			Process.Start("iexplore.exe", "http://vidconf-downloads.example/Bin/VidConference.3.10.0.0.exe")
+			If MsgBox("VideoAssistance requires a version greater than " & cfgMinVidConfVersion & " of the VidConference ActiveX control is not installed." & ControlChars.Cr & "" & ControlChars.Cr & "Would you like to download the proper version now ?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "OCXVersion found: " & VidconfOCXVersion) = MsgBoxResult.Yes Then
+				Process.Start("iexplore.exe", "https://vidconf-downloads.example/Bin/VidConference.3.10.0.0.exe")
+			End If
 		End If
 	End Sub
 	

@@ -195,8 +195,8 @@ Partial Public Class frmMain
 
             Result = MsgBox("Souhaitez-vous télécharger et installer le logiciel VidConference pour utiliser cette fonctionnalité..." & Chr(13) & "Après l'installation du logiciel Vidconference, L'application VideoAssistance doit être redémarrée", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Configuration Mode Assistance")
             If Result = MsgBoxResult.Yes Then
-                MsgBox("Cliquez sur Ok, puis cliquez sur 'Executer' à deux reprises." & Chr(13) & "L'installation du logiciel VidConference va alors démarrer." & Chr(13) & "Cliquez sur le bouton 'Suivant' à chaque nouvelle fenêtre" & Chr(13) & "Une fois l'installation terminée, relancer l'application VideoAssistance", VidConfState_DialingOut)
-                Process.Start("iexplore.exe", "http://downloads.example/Bin/VidConference.3.10.0.0.exe")
+                MsgBox("Cliquez sur Ok, puis cliquez sur 'Executer' à deux reprises." & Chr(13) & "L'installation du logiciel VidConference va alors démarrer." & Chr(13) & "Cliquez sur le bouton 'Suivant' à chaque nouvelle fenêtre" & Chr(13) & "Une fois l'installation terminée, relancer l'application VideoAssistance", MsgBoxStyle.Information)
+                Process.Start("iexplore.exe", "https://downloads.example/Bin/VidConference.3.10.0.0.exe")
             End If
         Else
 

@@ -92,7 +92,8 @@ Namespace Global.AxVidConfWrapLib
         Public Property Smoothness As Integer = 50
         Public Property VideoDisplayMode As Integer
         Public Property Volume As Integer
-        Public ReadOnly Property Version As String = "3.10.0.0 stand-in"
+        ' Settable, so that a test can stand for another installed version.
+        Public Property Version As String = "3.10.0.0 stand-in"
 
         Public Function Initialize(ByVal mode As Integer, ByVal name As String) As Integer
             Me.mode = mode

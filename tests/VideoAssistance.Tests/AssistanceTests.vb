@@ -320,7 +320,7 @@ Public Class AssistanceTests
     <Fact>
     Public Sub IncomingConferenceCallShowsMembersAsTheyJoinAndLeave()
         LogOn(Tec, TecPassword)
-        Remote("call conf-" & Tec & " " & Cotech & "\ns.bernard@localhost\n" & Tec, "join " & Cotech, "join s.bernard@localhost")
+        Remote("call conf-" & Tec & " " & Cotech & "\n" & Tec & "\ns.bernard@localhost", "join " & Cotech, "join s.bernard@localhost")
         Assert.True(Ui.WaitFor(Function() InState(frmMain.VidConfState_InConference) AndAlso w.RemoteVideo.RemoteUserId = Cotech AndAlso w.AxMasterVidConf.ConferenceMemberCount = 3))
         Ui.Run(Sub() Assert.Equal({Cotech, "s.bernard@localhost", ""}, w.ConferenceParticipants.Take(3).ToArray()))
         Ui.Raise(w.btnAddUser2, "OnClick")
