@@ -488,7 +488,7 @@ Partial Public Class frmConfig
 
     Private Sub tmrStats_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrStats.Tick
         ' Statistics are read only while IsState matches VidConfState with these arguments.
-        If VBTools.IsState(frmMain.DefInstance.VidConfState, 4, 512, 0, 0, 0) Then
+        If VBTools.IsState(frmMain.DefInstance.VidConfState, frmMain.VidConfState_InP2PCommunication, frmMain.VidConfState_InConference) Then
             UpdateStats()
         End If
         ' The trackbars follow volume changes made elsewhere, once per tick.

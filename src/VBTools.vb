@@ -734,7 +734,7 @@ Module VBTools
 
     Public Sub VidConfSendData(ByVal DataChannelID As String, ByVal StMsg As String)
         ' Nothing is sent while bit 512 of VidConfState is set.
-        If Not IsState(frmMain.DefInstance.VidConfState, 512) Then
+        If Not IsState(frmMain.DefInstance.VidConfState, frmMain.VidConfState_InConference) Then
             frmMain.DefInstance.AxMasterVidConf.SendData(DataChannelID, StMsg)
         End If
     End Sub

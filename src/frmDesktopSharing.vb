@@ -53,7 +53,7 @@ Public Class frmDesktopSharing
         End If
 
         DefInstance.AxMasterVidConf.MuteOutgoingVideo = True
-        SetState(DefInstance.VidConfState, 16)
+        SetState(DefInstance.VidConfState, VidConfState_PauseVideo)
         CType(btnSendVideo, Control).Text = DefInstance.RMStrings.GetString("btnDsSendVideo")
 
         ' Iterate thru content of SharableObjects collection, find one of ObjectType 'Desktop'
@@ -101,7 +101,7 @@ Public Class frmDesktopSharing
         ' Closing the conference when Desktop Sharing is active on iVC Pro has led to crashing iVC.
         ' Therefore, resources need to be released before leaving the conference
         '----------------------------
-        UnSetState(DefInstance.VidConfState, 32)
+        UnSetState(DefInstance.VidConfState, VidConfState_DeskSharing)
         ' Send a message to our peer to stop application sharing display
         '--------------------------------------------------------------
         VidConfSendData(DefInstance.cfgDataChannelID, "SharingDesktop=0")
@@ -116,7 +116,7 @@ Public Class frmDesktopSharing
         DefInstance.Show()
 
         ' Unmuting and clearing bit 16 together keeps the toggle consistent for the next session.
-        UnSetState(DefInstance.VidConfState, 16)
+        UnSetState(DefInstance.VidConfState, VidConfState_PauseVideo)
         CType(btnSendVideo, Control).Text = DefInstance.RMStrings.GetString("btnDsStopVideo")
         DefInstance.AxMasterVidConf.MuteOutgoingVideo = False
 
@@ -126,14 +126,14 @@ Public Class frmDesktopSharing
 
         ' Flips the mute, the caption and bit 16 together. The caption names the action the next
         ' click will take.
-        If IsState(DefInstance.VidConfState, 16, 0, 0, 0, 0) Then
+        If IsState(DefInstance.VidConfState, VidConfState_PauseVideo) Then
             DefInstance.AxMasterVidConf.MuteOutgoingVideo = False
             CType(btnSendVideo, Control).Text = DefInstance.RMStrings.GetString("btnDsStopVideo")
-            UnSetState(DefInstance.VidConfState, 16)
+            UnSetState(DefInstance.VidConfState, VidConfState_PauseVideo)
         Else
             DefInstance.AxMasterVidConf.MuteOutgoingVideo = True
             CType(btnSendVideo, Control).Text = DefInstance.RMStrings.GetString("btnDsSendVideo")
-            SetState(DefInstance.VidConfState, 16)
+            SetState(DefInstance.VidConfState, VidConfState_PauseVideo)
         End If
 
     End Sub

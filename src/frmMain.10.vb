@@ -128,7 +128,7 @@ Partial Public Class frmMain
             RemoteVideo = TempVideo
         End If
 
-        If IsState(VidConfState, VidConfState_InConference, 4, 0, 0, 0) Then
+        If IsState(VidConfState, VidConfState_InConference, VidConfState_InP2PCommunication) Then
             If cfgIsTechliner = 0 Then
                 BigLocal()
             Else
@@ -192,31 +192,31 @@ Partial Public Class frmMain
     Private Sub UpdateControlsTabModeAssistance()
 
         ' The share button stays hidden while the remote side is sharing.
-        btnShareDesktop.Visible = IsState(VidConfState, 4, 0, 0, 0, 0) And Not cfgRemoteIsSharing And Not IsState(VidConfState, 32, 0, 0, 0, 0) And (cfgIsTechliner = 0) And cfgDesktopSharingAvailable
+        btnShareDesktop.Visible = IsState(VidConfState, VidConfState_InP2PCommunication) And Not cfgRemoteIsSharing And Not IsState(VidConfState, VidConfState_DeskSharing) And (cfgIsTechliner = 0) And cfgDesktopSharingAvailable
         ' For the technician before a call, an empty call id or one containing "..." keeps the
         ' dial button hidden.
-        btnDial.Visible = ((cfgIsTechliner = 1) And IsState(VidConfState, 1, 0, 0, 0, 0) And comboCallId.Text.IndexOf("...") = -1 And comboCallId.Text <> "") Or (IsState(VidConfState, 4, VidConfState_InConference, 0, 0, 0))
-        comboCallId.Visible = (cfgIsTechliner = 1) And IsState(VidConfState, 1, 0, 0, 0, 0)
-        btnUseCamera.Visible = Not IsState(VidConfState, 4, VidConfState_InConference, 0, 0, 0) And IsState(VidConfState, 1, 0, 0, 0, 0) And isCameraPresent()
-        btnBrightnessRemote.Visible = IsState(VidConfState, 4, 0, 0, 0, 0) Or (isCameraPresent() And IsState(VidConfState, 2, 0, 0, 0, 0))
+        btnDial.Visible = ((cfgIsTechliner = 1) And IsState(VidConfState, VidConfState_LoggedOn) And comboCallId.Text.IndexOf("...") = -1 And comboCallId.Text <> "") Or (IsState(VidConfState, VidConfState_InP2PCommunication, VidConfState_InConference))
+        comboCallId.Visible = (cfgIsTechliner = 1) And IsState(VidConfState, VidConfState_LoggedOn)
+        btnUseCamera.Visible = Not IsState(VidConfState, VidConfState_InP2PCommunication, VidConfState_InConference) And IsState(VidConfState, VidConfState_LoggedOn) And isCameraPresent()
+        btnBrightnessRemote.Visible = IsState(VidConfState, VidConfState_InP2PCommunication) Or (isCameraPresent() And IsState(VidConfState, VidConfState_ActiveAV))
         tbrBrigthnessRemote.Visible = btnBrightnessRemote.Visible
 
         ' Set audio volume control buttons visibility depending on whether they are used or not for which version (driven by CURRENT conf state)
 
-        btnSpeaker.Visible = IsState(VidConfState, 4, VidConfState_InConference, 0, 0, 0)
-        btnMicrophone.Visible = IsState(VidConfState, 4, VidConfState_InConference, 0, 0, 0)
-        tbrMicrophone.Visible = IsState(VidConfState, 4, VidConfState_InConference, 0, 0, 0)
-        tbrSpeaker.Visible = IsState(VidConfState, 4, VidConfState_InConference, 0, 0, 0)
+        btnSpeaker.Visible = IsState(VidConfState, VidConfState_InP2PCommunication, VidConfState_InConference)
+        btnMicrophone.Visible = IsState(VidConfState, VidConfState_InP2PCommunication, VidConfState_InConference)
+        tbrMicrophone.Visible = IsState(VidConfState, VidConfState_InP2PCommunication, VidConfState_InConference)
+        tbrSpeaker.Visible = IsState(VidConfState, VidConfState_InP2PCommunication, VidConfState_InConference)
 
-        btnVideoPermutation.Visible = IsState(VidConfState, 4, VidConfState_InConference, 0, 0, 0)
+        btnVideoPermutation.Visible = IsState(VidConfState, VidConfState_InP2PCommunication, VidConfState_InConference)
 
         UpdatelblRemoteID()
 
-        If Not IsState(VidConfState, VidConfState_InConference, 0, 0, 0, 0) Then
+        If Not IsState(VidConfState, VidConfState_InConference) Then
             ' Visibility of the add buttons is decided here. SetBtnAddUserState below only changes
             ' their image and tooltip.
             btnAddUser1.Visible = (comboCallId2.Visible And (cfgIsTechliner = 1))
-            btnAddUser2.Visible = IsState(VidConfState, 1, 0, 0, 0, 0) And cfgConferenceAvailable And (cfgIsTechliner = 1) And Not IsState(VidConfState, 4, 0, 0, 0, 0)
+            btnAddUser2.Visible = IsState(VidConfState, VidConfState_LoggedOn) And cfgConferenceAvailable And (cfgIsTechliner = 1) And Not IsState(VidConfState, VidConfState_InP2PCommunication)
             btnAddUser3.Visible = (comboCallId2.Visible And (cfgIsTechliner = 1))
             btnAddUser4.Visible = (comboCallId3.Visible And (cfgIsTechliner = 1))
             btnAddUser5.Visible = (comboCallId4.Visible And (cfgIsTechliner = 1))
@@ -227,7 +227,7 @@ Partial Public Class frmMain
             btnDialUser5.Visible = False
 
             ' Cache les comboCallId2/3/4/5 si pas en mode conf
-            If IsState(VidConfState, 4, 0, 0, 0, 0) Then
+            If IsState(VidConfState, VidConfState_InP2PCommunication) Then
                 comboCallId2.Visible = False
                 comboCallId3.Visible = False
                 comboCallId4.Visible = False
@@ -272,7 +272,7 @@ Partial Public Class frmMain
         End If
 
         ' Focus
-        If IsState(VidConfState, 4, 0, 0, 0, 0) And (cfgIsTechliner = 1) Then
+        If IsState(VidConfState, VidConfState_InP2PCommunication) And (cfgIsTechliner = 1) Then
             If cfgRemoteVisioClipCameraDevicePlugged Then
                 btnFocusRemote.Visible = True
 
@@ -330,11 +330,11 @@ Partial Public Class frmMain
             End If
         End If
 
-        btnRecordRemotePhoto.Visible = IsState(VidConfState, 4, VidConfState_InConference, 0, 0, 0)
-        btnFullScreenRemote.Visible = IsState(VidConfState, 4, VidConfState_InConference, 0, 0, 0)
+        btnRecordRemotePhoto.Visible = IsState(VidConfState, VidConfState_InP2PCommunication, VidConfState_InConference)
+        btnFullScreenRemote.Visible = IsState(VidConfState, VidConfState_InP2PCommunication, VidConfState_InConference)
         btnExploreDirectoryRemote.Visible = True
-        btnSendFileRemote.Visible = IsState(VidConfState, 4, VidConfState_InConference, 0, 0, 0)
-        lblTransmitDescription.Visible = (cfgIsTechliner = 1) And IsState(VidConfState, 4, VidConfState_InConference, 0, 0, 0)
+        btnSendFileRemote.Visible = IsState(VidConfState, VidConfState_InP2PCommunication, VidConfState_InConference)
+        lblTransmitDescription.Visible = (cfgIsTechliner = 1) And IsState(VidConfState, VidConfState_InP2PCommunication, VidConfState_InConference)
         tbrTransmitBandwidth.Visible = lblTransmitDescription.Visible
         lblTransmitBandwidth.Visible = lblTransmitDescription.Visible
         lblTransmitBWMin.Visible = lblTransmitDescription.Visible
@@ -357,7 +357,7 @@ Partial Public Class frmMain
         LastVideoWidth = VideoWidth
 
         ' Dialing out already shows the hang-up image and tooltip.
-        If (IsState(VidConfState, 4, VidConfState_DialingOut, VidConfState_InConference, 0, 0)) Then
+        If (IsState(VidConfState, VidConfState_InP2PCommunication, VidConfState_DialingOut, VidConfState_InConference)) Then
             ToolTip1.SetToolTip(btnDial, RMStrings.GetString("btnDial_EndCall"))
             btnDial.Image = System.Drawing.Image.FromStream(APP.GetResource("btn_hangup.png"))
             ' DoEvents lets the hang-up image paint at once. Any pending events, including ones
@@ -371,12 +371,12 @@ Partial Public Class frmMain
 
     Private Sub UpdatelblRemoteID()
         ' In any state not matched here the label text is left as it was.
-        If IsState(VidConfState, VidConfState_InConference, 0, 0, 0, 0) Then
+        If IsState(VidConfState, VidConfState_InConference) Then
             lblRemoteID.Text = NbOfConnectedParticipants() & " " & RMStrings.GetString("frmMain.lblParticipantsID_connected") & vbNewLine & ConferenceName
-        ElseIf IsState(VidConfState, 4, 0, 0, 0, 0) Then
+        ElseIf IsState(VidConfState, VidConfState_InP2PCommunication) Then
             lblRemoteID.Text = AxMasterVidConf.RemoteDisplayName
         End If
-        lblRemoteID.Visible = IsState(VidConfState, 4, VidConfState_InConference, 0, 0, 0)
+        lblRemoteID.Visible = IsState(VidConfState, VidConfState_InP2PCommunication, VidConfState_InConference)
     End Sub
 
     Private Sub SetBtnAddUserState(ByRef bouton As System.Windows.Forms.PictureBox, ByVal state As Integer)

@@ -57,21 +57,21 @@ Partial Public Class frmMain
             AxVideoGrabberNET1.VideoDevice = cfgVideoDevice
         End If
 
-        If VBTools.IsState(VideoGrabberState, 1, 0, 0, 0, 0) Then
+        If VBTools.IsState(VideoGrabberState, VideoGrabberState_ShowCamera) Then
             btnStartPreview.Text = RMStrings.GetString("btnShowPreview_Hide")
         Else
             btnStartPreview.Text = RMStrings.GetString("frmMain.btnStartPreview.Text")
         End If
         ' Preview and configuration are both locked while the grabber is in state 8.
-        btnStartPreview.Enabled = Not (VBTools.IsState(VideoGrabberState, 8, 0, 0, 0, 0))
+        btnStartPreview.Enabled = Not (VBTools.IsState(VideoGrabberState, VideoGrabberState_RecordVideo))
 
-        btnConfig.Enabled = Not (VBTools.IsState(VideoGrabberState, 8, 0, 0, 0, 0))
+        btnConfig.Enabled = Not (VBTools.IsState(VideoGrabberState, VideoGrabberState_RecordVideo))
 
 
         chkFilterFile.Enabled = Not (comboIdCar.Text = "")
 
         ' The focus trackbar and infinity button always follow btnFocus visibility, set here.
-        btnFocus.Visible = (IsVisioClipProxyOpen() And (Not VBTools.IsState(VidConfState, VidConfState_InConference, 4, 0, 0, 0)))
+        btnFocus.Visible = (IsVisioClipProxyOpen() And (Not VBTools.IsState(VidConfState, VidConfState_InConference, VidConfState_InP2PCommunication)))
         tbrFocus.Visible = btnFocus.Visible
         btnInfinity.Visible = btnFocus.Visible
         If cfgAutoFocus Then
@@ -99,7 +99,7 @@ Partial Public Class frmMain
 
             End If
 
-            If VBTools.IsState(VideoGrabberState, 1, 0, 0, 0, 0) = True Then
+            If VBTools.IsState(VideoGrabberState, VideoGrabberState_ShowCamera) = True Then
                 ' Maps the camera value onto the trackbar range, with full scale at 65400 (654 *
                 ' 100). Example: 32700 / 654 / 100 = 0.5, so a 0..100 bar gets 50.
                 tbrBrightness.Value = CInt(Math.Round(tbrBrightness.Minimum + ((cfgVisioClipCameraBrightness / 654) / 100) * (tbrBrightness.Maximum - tbrBrightness.Minimum)))
@@ -111,11 +111,11 @@ Partial Public Class frmMain
             ShowInactivityPicture()
         End If
 
-        tbrMediaPlayer.Visible = VBTools.IsState(VideoGrabberState, 4, 0, 0, 0, 0)
-        edtFrameCount.Visible = (VBTools.IsState(VideoGrabberState, 4, 0, 0, 0, 0) Or VBTools.IsState(VideoGrabberState, 8, 0, 0, 0, 0))
+        tbrMediaPlayer.Visible = VBTools.IsState(VideoGrabberState, VideoGrabberState_ShowVideo)
+        edtFrameCount.Visible = (VBTools.IsState(VideoGrabberState, VideoGrabberState_ShowVideo) Or VBTools.IsState(VideoGrabberState, VideoGrabberState_RecordVideo))
 
         ' The play image is shown in state 16 or when idle (0). Every other state shows pause.
-        If (VBTools.IsState(VideoGrabberState, 16, 0, 0, 0, 0) Or (VideoGrabberState = 0)) Then
+        If (VBTools.IsState(VideoGrabberState, VideoGrabberState_Paused) Or (VideoGrabberState = 0)) Then
             btnShowMedia.Image = System.Drawing.Image.FromStream(APP.GetResource("btn_play.png"))
         Else
             btnShowMedia.Image = System.Drawing.Image.FromStream(APP.GetResource("btn_pause.png"))
@@ -125,16 +125,16 @@ Partial Public Class frmMain
         tbrBrightness.Visible = Not (AxVideoGrabberNET1.CurrentState = vidgrab_NET.TxCurrentState.vsCS_Stop)
 
 
-        btnStopMedia.Visible = VBTools.IsState(VideoGrabberState, 4, 8, 0, 0, 0)
+        btnStopMedia.Visible = VBTools.IsState(VideoGrabberState, VideoGrabberState_ShowVideo, VideoGrabberState_RecordVideo)
         btnFullScreen.Visible = (VideoGrabberState > 0)
-        btnFlipVertical.Visible = ((Not VideoGrabberState = 0) And (Not (VBTools.IsState(VideoGrabberState, 8, 0, 0, 0, 0))))
+        btnFlipVertical.Visible = ((Not VideoGrabberState = 0) And (Not (VBTools.IsState(VideoGrabberState, VideoGrabberState_RecordVideo))))
 
-        btnStartPreview.Visible = (isCameraPresent() And (Not VBTools.IsState(VidConfState, 4, 0, VidConfState_InConference, 0, 0)))
+        btnStartPreview.Visible = (isCameraPresent() And (Not VBTools.IsState(VidConfState, VidConfState_InP2PCommunication, 0, VidConfState_InConference)))
         ' Only .WMV files get a play button. The test ignores case because of ToUpper.
         btnShowMedia.Visible = SelectedMediaFile.ToUpper.EndsWith(".WMV")
         btnDeleteFile.Visible = Not (SelectedMediaFile = "")
         btnExploreDirectory.Visible = Not (CurMediaDir = "")
-        btnRecordVideo.Visible = (cfgAllowRecord And VBTools.IsState(VideoGrabberState, 1, 0, 0, 0, 0) And (Not VBTools.IsState(VideoGrabberState, 8, 0, 0, 0, 0)))
+        btnRecordVideo.Visible = (cfgAllowRecord And VBTools.IsState(VideoGrabberState, VideoGrabberState_ShowCamera) And (Not VBTools.IsState(VideoGrabberState, VideoGrabberState_RecordVideo)))
         btnRecordPhoto.Visible = (cfgAllowRecord And (VideoGrabberState > 0))
 
         btnFreeHandDraw.Visible = (VideoGrabberState > 0)
@@ -161,7 +161,7 @@ Partial Public Class frmMain
             If dcIF2 IsNot Nothing Then
                 btnFileSend.Visible = dcIF2.IsFileTransferAvailable()
                 ' Sending needs a selected file and no transfer already in progress.
-                btnFileSend.Enabled = (Not (SelectedMediaFile = "")) And (Not (VBTools.IsState(VidConfState, VidConfState_TransferingFile, 0, 0, 0, 0)))
+                btnFileSend.Enabled = (Not (SelectedMediaFile = "")) And (Not (VBTools.IsState(VidConfState, VidConfState_TransferingFile)))
             End If
         Catch ex As Exception
 

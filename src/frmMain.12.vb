@@ -45,7 +45,7 @@ Partial Public Class frmMain
         ' tooltips that are displayed in any possible situation
 
         ' connection state
-        If IsState(Me.VidConfState, 1) Then
+        If IsState(Me.VidConfState, VidConfState_LoggedOn) Then
             ' When the fourth character is a colon, the first four characters are dropped from the
             ' displayed name, so "abc:name" shows as "name".
             If AxMasterVidConf.LocalDisplayName.IndexOf(":") = 3 Then
@@ -59,24 +59,24 @@ Partial Public Class frmMain
         End If
 
         'if the user has modified the current tabmode (i.e. picture preview while not recording), everything is known
-        If TabMode.SelectedTab Is TabModeLocal And (Not (IsState(Me.VidConfState, 4, VidConfState_InConference))) Then
-            If IsState(VideoGrabberState, 2) Then
+        If TabMode.SelectedTab Is TabModeLocal And (Not (IsState(Me.VidConfState, VidConfState_InP2PCommunication, VidConfState_InConference))) Then
+            If IsState(VideoGrabberState, VideoGrabberState_ShowPicture) Then
                 Me.stpVideoStatus.Text = RMStrings.GetString("msgStPictureDisplay")             ' Displaying archived picture
-            ElseIf IsState(VideoGrabberState, 4) And Not IsState(VideoGrabberState, 16) Then
+            ElseIf IsState(VideoGrabberState, VideoGrabberState_ShowVideo) And Not IsState(VideoGrabberState, VideoGrabberState_Paused) Then
                 Me.stpVideoStatus.Text = RMStrings.GetString("msgStPlayerRunning")
                 Me.ToolTip1.SetToolTip(btnShowMedia, "Faire un arrêt sur image")
-            ElseIf IsState(VideoGrabberState, 8) Then
+            ElseIf IsState(VideoGrabberState, VideoGrabberState_RecordVideo) Then
                 Me.stpVideoStatus.Text = RMStrings.GetString("msgStRecorderRunning")            ' audio/video recording in progress
                 Me.stpFileInfo.Text = RMStrings.GetString("msgStClickStop")
-            ElseIf IsState(VideoGrabberState, 4) And IsState(VideoGrabberState, 16) Then
+            ElseIf IsState(VideoGrabberState, VideoGrabberState_ShowVideo) And IsState(VideoGrabberState, VideoGrabberState_Paused) Then
                 Me.stpVideoStatus.Text = RMStrings.GetString("msgStPlayerPaused")
                 Me.ToolTip1.SetToolTip(btnShowMedia, RMStrings.GetString("ToolTipResumePlayer"))
                 Me.stpFileInfo.Text = RMStrings.GetString("msgStPressEnter")
-            ElseIf IsState(VideoGrabberState, 1) And Not IsState(VideoGrabberState, 16) Then
+            ElseIf IsState(VideoGrabberState, VideoGrabberState_ShowCamera) And Not IsState(VideoGrabberState, VideoGrabberState_Paused) Then
                 Me.stpVideoStatus.Text = RMStrings.GetString("msgStCameraPreview")
                 Me.stpFileInfo.Text = ""
                 Me.ToolTip1.SetToolTip(btnShowMedia, RMStrings.GetString("ToolTipStillPicture"))
-            ElseIf IsState(VideoGrabberState, 1) And IsState(VideoGrabberState, 16) Then
+            ElseIf IsState(VideoGrabberState, VideoGrabberState_ShowCamera) And IsState(VideoGrabberState, VideoGrabberState_Paused) Then
                 Me.stpVideoStatus.Text = RMStrings.GetString("msgStCameraPreviewPaused")
                 Me.stpFileInfo.Text = RMStrings.GetString("msgStPressEnter")
                 Me.ToolTip1.SetToolTip(btnShowMedia, RMStrings.GetString("ToolTipResumeCameraDisplay"))
@@ -86,12 +86,12 @@ Partial Public Class frmMain
             End If
 
 
-        ElseIf IsState(VidConfState, 1) And (Not (IsState(Me.VidConfState, 4, VidConfState_InConference))) Then
+        ElseIf IsState(VidConfState, VidConfState_LoggedOn) And (Not (IsState(Me.VidConfState, VidConfState_InP2PCommunication, VidConfState_InConference))) Then
             Me.stpVideoStatus.Text = RMStrings.GetString("msgStVidConfCameraPreview")         ' specific system (MS/Wildfire/Netmeeting/Proxim ?)
-        ElseIf IsState(VidConfState, 1) And (Not (IsState(Me.VidConfState, 4, VidConfState_InConference))) Then
+        ElseIf IsState(VidConfState, VidConfState_LoggedOn) And (Not (IsState(Me.VidConfState, VidConfState_InP2PCommunication, VidConfState_InConference))) Then
             ' this is a specific system
             Me.stpVideoStatus.Text = RMStrings.GetString("msgStVidConfNoPreview")             ' specific system (MS/Wildfire/Netmeeting/Proxim ?)
-        ElseIf IsState(VidConfState, 4, VidConfState_InConference) Then
+        ElseIf IsState(VidConfState, VidConfState_InP2PCommunication, VidConfState_InConference) Then
             Me.stpVideoStatus.Text = RMStrings.GetString("msgStVidConfCommunication")             ' specific system (MS/Wildfire/Netmeeting/Proxim ?)
         Else
             Me.stpFileInfo.Text = ""
@@ -108,7 +108,7 @@ Partial Public Class frmMain
 
         AxVideoGrabberNET1.LogoDisplayed = False
 
-        If IsState(VideoGrabberState, 1) Then
+        If IsState(VideoGrabberState, VideoGrabberState_ShowCamera) Then
             ' The camera brightness is saved only while previewing, so the reset to 50 for
             ' playback does not overwrite the camera setting.
             cfgCameraBrightness = tbrBrightness.Value
@@ -166,15 +166,15 @@ Partial Public Class frmMain
             ' The media type comes only from the extension. JPG gives state 2 and WMV gives state
             ' 4; any other file leaves the state at 0.
             If SelectedMediaFile.ToUpper.EndsWith("JPG") Then
-                VideoGrabberState = 2
+                VideoGrabberState = VideoGrabberState_ShowPicture
             ElseIf SelectedMediaFile.ToUpper.EndsWith("WMV") Then
                 VideoDurationInitialized = False
-                VideoGrabberState = 4
+                VideoGrabberState = VideoGrabberState_ShowVideo
                 ' During a conference a video is opened paused (state 4 plus 16), so playback does
                 ' not start on its own.
-                If IsState(VidConfState, 4) Then
+                If IsState(VidConfState, VidConfState_InP2PCommunication) Then
                     AxVideoGrabberNET1.PausePlayer()
-                    SetState(VideoGrabberState, 16)
+                    SetState(VideoGrabberState, VideoGrabberState_Paused)
                 End If
             End If
         End If
@@ -202,7 +202,7 @@ Partial Public Class frmMain
         ' reload the iamge and save the rotation in the player (and grabber )
         ' if the media is an image only
 
-        If IsState(VideoGrabberState, 2) Then
+        If IsState(VideoGrabberState, VideoGrabberState_ShowPicture) Then
             ' A still picture is reopened so the new rotation is applied to it.
             AxVideoGrabberNET1.OpenPlayer()
         End If
@@ -210,7 +210,7 @@ Partial Public Class frmMain
         ' this is the code inherited from v 2.1 to handle rotation of WMVs
         ' on SlowDownVideo(). It has to be put in relation with the implementation
         ' of ResumePAUSE() at control bar level
-        If IsState(VideoGrabberState, 4) Then
+        If IsState(VideoGrabberState, VideoGrabberState_ShowVideo) Then
             ' A video is reopened at its current frame, so the rotation applies without restarting
             ' from the beginning.
             dblCurrentFramePosition = AxVideoGrabberNET1.PlayerFramePosition
@@ -361,7 +361,7 @@ Partial Public Class frmMain
 
             ' Hide the Connecting... picture added to patch the unfunctional
             ' Techliner
-            If IsState(VideoGrabberState, 1) And AxVideoGrabberNET1.CurrentState <> 1 And isCameraPresent() Then
+            If IsState(VideoGrabberState, VideoGrabberState_ShowCamera) And AxVideoGrabberNET1.CurrentState <> 1 And isCameraPresent() Then
                 AxVideoGrabberNET1.StartPreview()
                 UpdateControlsTabModeLocal()
             End If

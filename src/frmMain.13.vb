@@ -115,7 +115,7 @@ Partial Public Class frmMain
         Else
             ' On a Techliner the remote brightness is applied only when VBTools.IsState returns
             ' False for the conference flag.
-            If Not VBTools.IsState(VidConfState, VidConfState_InConference, 4, 0, 0, 0) Then
+            If Not VBTools.IsState(VidConfState, VidConfState_InConference, VidConfState_InP2PCommunication) Then
                 RemoteVideo.Brightness = Me.tbrBrigthnessRemote.Value
             End If
         End If
@@ -383,7 +383,7 @@ Partial Public Class frmMain
 
     Private Sub RefreshConferenceParticipantList()
         Dim TheI As Integer
-        If VBTools.IsState(VidConfState, VidConfState_InConference, 0, 0, 0, 0) Then
+        If VBTools.IsState(VidConfState, VidConfState_InConference) Then
             'refresh cards
             For TheI = 0 To System.Array.IndexOf(ConferenceParticipants, "") - 1
                 If TheI = 0 Then

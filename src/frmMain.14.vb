@@ -377,12 +377,12 @@ Partial Public Class frmMain
 
 
     Private Sub tbrBrigthnessRemote_Scroll(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbrBrigthnessRemote.Scroll
-        If IsState(VidConfState, 4, 0, 0, 0, 0) And cfgIsTechliner = 1 Then
+        If IsState(VidConfState, VidConfState_InP2PCommunication) And cfgIsTechliner = 1 Then
             VidConfSendData(cfgDataChannelID, "cfgRemoteBrightness=" & tbrBrigthnessRemote.Value)
-        ElseIf IsState(VidConfState, 4, VidConfState_InConference, 0, 0, 0) And cfgIsTechliner = 0 Then
+        ElseIf IsState(VidConfState, VidConfState_InP2PCommunication, VidConfState_InConference) And cfgIsTechliner = 0 Then
             VidConfSendData(cfgDataChannelID, "cfgRemoteBrightness=" & tbrBrigthnessRemote.Value)
             MatchVisioClipLightWithTbrRemoteBrightnessValue()
-        ElseIf Not IsState(VidConfState, 4, VidConfState_InConference, 0, 0, 0) Then
+        ElseIf Not IsState(VidConfState, VidConfState_InP2PCommunication, VidConfState_InConference) Then
             MatchVisioClipLightWithTbrRemoteBrightnessValue()
         End If
         RefreshBtnBrightnessRemote()
@@ -398,7 +398,7 @@ Partial Public Class frmMain
             nvsi.FocusPosition = tbrFocusRemote.Value
         End If
 
-        If IsState(VidConfState, 4, 0, 0, 0, 0) And cfgRemoteVisioClipCameraDevicePlugged Then
+        If IsState(VidConfState, VidConfState_InP2PCommunication) And cfgRemoteVisioClipCameraDevicePlugged Then
             VidConfSendData(cfgDataChannelID, "cfgFocusPosition=" & cfgFocusPosition)
         End If
 

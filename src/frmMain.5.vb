@@ -266,7 +266,7 @@ Public Sub FollowMainFormLoading()
     'Test la présence de la visioclip of shared cam.
     If isCameraPresent Then 
         ' The camera flag set here is cleared again below, whatever the camera test found.
-        VideoGrabberState = 1
+        VideoGrabberState = VideoGrabberState_ShowCamera
         cfgCameraBusyInVideoGrabber = true
     Else 
         VideoGrabberState = 0
@@ -395,7 +395,7 @@ Private Sub chkThumbs_CheckedChanged(ByVal sender As System.Object, ByVal e As S
         SelectedMediaFile = ""
         ' Leaves VideoGrabberState alone when it already matches state 1; otherwise it is reset to
         ' 0 after the player closes.
-        If Not IsState(VideoGrabberState, 1, 0, 0, 0, 0) Then VideoGrabberState = 0
+        If Not IsState(VideoGrabberState, VideoGrabberState_ShowCamera) Then VideoGrabberState = 0
         
         UpdateControlsState()
     End If
@@ -409,7 +409,7 @@ Private Sub chkFilterFile_CheckedChanged(ByVal sender As System.Object, ByVal e 
     If FormLoaded Then
         SelectedMediaFile = ""
         ' A file being played is stopped before the filter setting changes and the list reloads.
-        If Not IsState(VideoGrabberState, 1, 0, 0, 0, 0) Then
+        If Not IsState(VideoGrabberState, VideoGrabberState_ShowCamera) Then
             'If it is itemChecked change, check if a file is currently being play or not and stop it.
             AxVideoGrabberNET1.Stop()
             ShowInactivityPicture()
@@ -486,7 +486,7 @@ Private Sub TabMode_SelectedIndexChanged(ByVal sender As Object, ByVal e As Syst
 
             AxMasterVidConf.MuteIncomingVideo = False
 
-            If IsState(VideoGrabberState, 1, 0, 0, 0, 0) Then
+            If IsState(VideoGrabberState, VideoGrabberState_ShowCamera) Then
 
                 'Le mode assistance n'est pas conçu pour être utilisé pendant la lecture de vidéos : affichage du logo inactivité
                 ShowConnectingPicture()
@@ -508,14 +508,14 @@ Private Sub TabMode_SelectedIndexChanged(ByVal sender As Object, ByVal e As Syst
             End If
 
             'if not online, try to log on
-            If IsState(VidConfState, 1, 0, 0, 0, 0) And Not IsState(VidConfState, 2, 0, 0, 0, 0) Then
+            If IsState(VidConfState, VidConfState_LoggedOn) And Not IsState(VidConfState, VidConfState_ActiveAV) Then
 
                 'And start transmiting
                 AxMasterVidConf.ActivateAV
                 Application.DoEvents()
 
                 ' Marked only after ActivateAV has been called.
-                SetState(VidConfState, 2) 'Marque le partage de données OK
+                SetState(VidConfState, VidConfState_ActiveAV) 'Marque le partage de données OK
 
                 tbrBrigthnessRemote.Value = tbrBrightness.Value
 
@@ -534,10 +534,10 @@ Private Sub TabMode_SelectedIndexChanged(ByVal sender As Object, ByVal e As Syst
         Else
 
             'Si on vient de quitter un état assistance actif
-            If Not IsState(VidConfState, 4, VidConfState_InConference, 0, 0, 0) Then
+            If Not IsState(VidConfState, VidConfState_InP2PCommunication, VidConfState_InConference) Then
 
                 'Affiche au poste local l'état de connexion.
-                If IsState(VidConfState, 8, 0, 0, 0, 0) Then
+                If IsState(VidConfState, VidConfState_LoggingIn) Then
                     HideConnectingPicture()
 
                     'Il faut forcer un état d'attente d'assistance à distance
@@ -552,7 +552,7 @@ Private Sub TabMode_SelectedIndexChanged(ByVal sender As Object, ByVal e As Syst
                 AxMasterVidConf.DeactivateAV()
                 ' Cleared together with DeactivateAV so the state matches the stopped data
                 ' sharing.
-                UnSetState(VidConfState, 2) 'Arrete le partage de données.
+                UnSetState(VidConfState, VidConfState_ActiveAV) 'Arrete le partage de données.
 
                 btnUseCamera.Text = rmstrings.GetString("frmMain.btnStartPreview.Text")
 
@@ -579,7 +579,7 @@ End Sub
 
 Private Sub tbrBrightness_Scroll(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbrBrightness.Scroll
 
-    If IsVisioClipProxyOpen() And IsState(VideoGrabberState, 1, 0, 0, 0, 0) Then
+    If IsVisioClipProxyOpen() And IsState(VideoGrabberState, VideoGrabberState_ShowCamera) Then
         ' Maps the slider position to a 0-100 percentage, then to the light scale in steps of 654.
         ' For a slider of 0..100 at 75, that is 75 * 654 = 49050. Math.Round rounds a .5 midpoint
         ' to the even value, so 12.5 % gives 12 * 654 = 7848.
@@ -728,7 +728,7 @@ End Sub
 
 Private Sub btnFocusRemote_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnFocusRemote.Click
 
-    If IsState(VidConfState, 4, 0, 0, 0, 0) Then
+    If IsState(VidConfState, VidConfState_InP2PCommunication) Then
 
         cfgAutoFocus = Not(cfgAutoFocus)
 
@@ -857,7 +857,7 @@ Private Sub btnRecordVideo_Click(ByVal sender As System.Object, ByVal e As Syste
     If comboIdCar.Text <> "" Then
         dtStart = DateTime.Now
         ' The state is set before StartRecording, so UpdateControlsState sees recording.
-        VideoGrabberState = 8
+        VideoGrabberState = VideoGrabberState_RecordVideo
         ' The .wmv extension matches the ASF recording settings made in Load. The name carries the
         ' time to the second plus the vehicle ID.
         AxVideoGrabberNET1.RecordingFileName = AxVideoGrabberNET1.StoragePath & String.Format("{0:yyyyMMdd-HHmmss}", dtStart) & "-" & comboIdCar.Text & ".wmv"

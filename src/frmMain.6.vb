@@ -63,7 +63,7 @@ Partial Public Class frmMain
 
         ' With bit 16 set the media is paused, so the button offers play; otherwise it offers
         ' pause.
-        If IsState(VideoGrabberState, 16, 0, 0, 0, 0) Then
+        If IsState(VideoGrabberState, VideoGrabberState_Paused) Then
 
             btnShowMedia.Image = Image.FromStream(VideoAssistance.APP.GetResource("btn_play.png"))
 
@@ -77,7 +77,7 @@ Partial Public Class frmMain
 
     Private Sub btnShowMedia_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnShowMedia.MouseDown
 
-        If IsState(VideoGrabberState, 16, 0, 0, 0, 0) Then
+        If IsState(VideoGrabberState, VideoGrabberState_Paused) Then
 
             btnShowMedia.Image = Image.FromStream(VideoAssistance.APP.GetResource("btn_play_pressed.png"))
 
@@ -95,31 +95,31 @@ Partial Public Class frmMain
     ''' </summary>
     Private Sub btnShowMedia_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnShowMedia.Click
 
-        If (IsState(VideoGrabberState, 4, 0, 0, 0, 0)) Or (IsState(VideoGrabberState, 1, 0, 0, 0, 0)) Then
+        If (IsState(VideoGrabberState, VideoGrabberState_ShowVideo)) Or (IsState(VideoGrabberState, VideoGrabberState_ShowCamera)) Then
 
-            If Not (IsState(VideoGrabberState, 16, 0, 0, 0, 0)) Then
+            If Not (IsState(VideoGrabberState, VideoGrabberState_Paused)) Then
 
-                If IsState(VideoGrabberState, 4, 0, 0, 0, 0) Then
+                If IsState(VideoGrabberState, VideoGrabberState_ShowVideo) Then
                     AxVideoGrabberNET1.PausePlayer()
                 End If
 
-                If IsState(VideoGrabberState, 1, 0, 0, 0, 0) Then
+                If IsState(VideoGrabberState, VideoGrabberState_ShowCamera) Then
                     AxVideoGrabberNET1.PausePreview()
                 End If
 
-                SetState(VideoGrabberState, 16)
+                SetState(VideoGrabberState, VideoGrabberState_Paused)
 
             Else
 
-                If IsState(VideoGrabberState, 4, 0, 0, 0, 0) Then
+                If IsState(VideoGrabberState, VideoGrabberState_ShowVideo) Then
                     AxVideoGrabberNET1.RunPlayer()
                 End If
 
-                If IsState(VideoGrabberState, 1, 0, 0, 0, 0) Then
+                If IsState(VideoGrabberState, VideoGrabberState_ShowCamera) Then
                     AxVideoGrabberNET1.ResumePreview()
                 End If
 
-                UnSetState(VideoGrabberState, 16)
+                UnSetState(VideoGrabberState, VideoGrabberState_Paused)
 
             End If
 
@@ -135,11 +135,11 @@ Partial Public Class frmMain
 
     Private Sub btnStopMedia_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnStopMedia.Click
 
-        If IsState(VideoGrabberState, 8, 0, 0, 0, 0) Then
+        If IsState(VideoGrabberState, VideoGrabberState_RecordVideo) Then
 
             ' Assigning 1 replaces every bit, so a pause bit (16) set during recording is dropped
             ' as well.
-            VideoGrabberState = 1
+            VideoGrabberState = VideoGrabberState_ShowCamera
             AxVideoGrabberNET1.StopRecording()
 
             ' Lets the file list pick up the file that recording just produced.
@@ -148,7 +148,7 @@ Partial Public Class frmMain
             'File Recording Start Shows a Connecting Video
             HideConnectingPicture()
 
-        ElseIf IsState(VideoGrabberState, 4, 0, 0, 0, 0) Then
+        ElseIf IsState(VideoGrabberState, VideoGrabberState_ShowVideo) Then
 
             ' Assigning 0 clears every state bit after the player is closed.
             VideoGrabberState = 0
@@ -179,7 +179,7 @@ Partial Public Class frmMain
         'Si caméra présente
         If isCameraPresent() Then
 
-            If IsState(VideoGrabberState, 1, 0, 0, 0, 0) Then
+            If IsState(VideoGrabberState, VideoGrabberState_ShowCamera) Then
 
                 ' The brightness in use is saved on stop and reapplied at the next start below.
                 cfgCameraBrightness = tbrBrightness.Value
@@ -194,7 +194,7 @@ Partial Public Class frmMain
                 ListView1.SelectedItems.Clear()
 
                 ' The state is set to preview before StartPreview is called.
-                VideoGrabberState = 1
+                VideoGrabberState = VideoGrabberState_ShowCamera
 
                 cfgCameraBusyInVideoGrabber = True
 
@@ -444,7 +444,7 @@ Partial Public Class frmMain
     Private Sub btnBrightness_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBrightness.Click
 
         'Si VisioClip est connecté .
-        If IsVisioClipProxyOpen() And IsState(VideoGrabberState, 1, 0, 0, 0, 0) Then
+        If IsVisioClipProxyOpen() And IsState(VideoGrabberState, VideoGrabberState_ShowCamera) Then
 
             'Si l'image est presque noire.
             If tbrBrightness.Value <= 32 Then
@@ -476,7 +476,7 @@ Partial Public Class frmMain
     Private Sub btnBrightnessRemote_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBrightnessRemote.Click
 
         'Si le Master TechLiner courant est un TechLiner Assistance
-        If IsState(VidConfState, 4, 0, 0, 0, 0) And cfgIsTechliner = 1 Then
+        If IsState(VidConfState, VidConfState_InP2PCommunication) And cfgIsTechliner = 1 Then
 
             If cfgRemoteVisioClipCameraDevicePlugged = True Then
 
@@ -523,7 +523,7 @@ Partial Public Class frmMain
 
     Private Sub btnRecordRemotePhoto_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnRecordRemotePhoto.Click
 
-        If IsState(VidConfState, 4, VidConfState_InConference, 0, 0, 0) Then
+        If IsState(VidConfState, VidConfState_InP2PCommunication, VidConfState_InConference) Then
 
             Dim curDate As DateTime = DateTime.Now
             ' Starts at 1 so that anything other than a 0 returned by Snapshot is treated as a
@@ -645,13 +645,13 @@ Partial Public Class frmMain
         Dim retCode As Integer
         Dim HandOffID As String
 
-        If IsState(VidConfState, 4, VidConfState_InConference, 0, 0, 0) Then
+        If IsState(VidConfState, VidConfState_InP2PCommunication, VidConfState_InConference) Then
 
             'Finir la conference en raccrochant
             AddLog("[VIDCONF] Appel Terminé avec " & AxMasterVidConf.RemoteDisplayName)
 
             ' Both conference bits are cleared before HangUp is called.
-            UnSetState(VidConfState, 4)
+            UnSetState(VidConfState, VidConfState_InP2PCommunication)
             UnSetState(VidConfState, VidConfState_InConference)
 
             AxMasterVidConf.HangUp("")
@@ -660,14 +660,14 @@ Partial Public Class frmMain
 
 
             'Créer une conférence avec deux interlocuteur si AddUser
-            If IsState(VidConfState, VidConfState_CreatingConference, 0, 0, 0, 0) And comboCallId2.Text <> "" And comboCallId2.Text.IndexOf("...") = -1 Then
+            If IsState(VidConfState, VidConfState_CreatingConference) And comboCallId2.Text <> "" And comboCallId2.Text.IndexOf("...") = -1 Then
 
                 StartConference()
 
             Else
 
                 'Invoquer
-                If IsState(VidConfState, VidConfState_DialingOut, 0, 0, 0, 0) Then
+                If IsState(VidConfState, VidConfState_DialingOut) Then
 
                     'Annuler la demande d'appel
                     UnSetState(VidConfState, VidConfState_DialingOut)
@@ -732,7 +732,7 @@ Partial Public Class frmMain
 
     Private Sub btnDial_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnDial.MouseDown
 
-        If IsState(VidConfState, 4, VidConfState_DialingOut, 0, 0, 0) Then
+        If IsState(VidConfState, VidConfState_InP2PCommunication, VidConfState_DialingOut) Then
 
             btnDial.Image = Image.FromStream(VideoAssistance.APP.GetResource("btn_hangup_pressed.png"))
 
@@ -746,7 +746,7 @@ Partial Public Class frmMain
 
     Private Sub btnDial_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnDial.MouseUp
 
-        If IsState(VidConfState, 4, VidConfState_DialingOut, 0, 0, 0) Then
+        If IsState(VidConfState, VidConfState_InP2PCommunication, VidConfState_DialingOut) Then
 
             btnDial.Image = Image.FromStream(VideoAssistance.APP.GetResource("btn_hangup.png"))
 
@@ -791,7 +791,7 @@ Partial Public Class frmMain
 
     Private Sub btnConfigAssistance_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnConfigAssistance.Click
 
-        If IsState(VidConfState, 4, VidConfState_InConference, 0, 0, 0) Then
+        If IsState(VidConfState, VidConfState_InP2PCommunication, VidConfState_InConference) Then
 
             'Ouvrir la config sur le tab Stats.
             Call btnConfig_Click("tabStats", Nothing)
@@ -901,7 +901,7 @@ Partial Public Class frmMain
             dsForm.Show()
 
             'Set DesktopSharing
-            SetState(VidConfState, 32)
+            SetState(VidConfState, VidConfState_DeskSharing)
 
             'Masquer le boutton afin de ne pas pouvoir réafficher une autre instance de dsForm.
             btnShareDesktop.Visible = False

@@ -43,13 +43,13 @@ Partial Public Class frmMain
     Private Sub btnUseCamera_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnUseCamera.Click
         ' Bit 2 tracks whether the camera is active; the button toggles it and its caption
         ' follows.
-        If IsState(VidConfState, 2, 0, 0, 0, 0) Then
+        If IsState(VidConfState, VidConfState_ActiveAV) Then
             AxMasterVidConf.DeactivateAV()
-            UnSetState(VidConfState, 2)
+            UnSetState(VidConfState, VidConfState_ActiveAV)
             btnUseCamera.Text = GetString("frmMain.btnStartPreview.Text")
         Else
             AxMasterVidConf.ActivateAV()
-            SetState(VidConfState, 2)
+            SetState(VidConfState, VidConfState_ActiveAV)
             ' Outgoing video is unmuted on every activation, so a camera turned back on starts
             ' sending again.
             AxMasterVidConf.MuteOutgoingVideo = False
@@ -64,11 +64,11 @@ Partial Public Class frmMain
         ' And binds tighter than Or, so the button shows either when all four first conditions
         ' hold, or whenever the second state test passes, whatever the text is.
         btnDial.Visible = cfgIsTechliner = 1 And _
-                           IsState(VidConfState, 1, 0, 0, 0, 0) And _
+                           IsState(VidConfState, VidConfState_LoggedOn) And _
                            (comboCallId.Text.IndexOf("...") = -1) And _
                            Not comboCallId.Text = "" _
                            Or _
-                           IsState(VidConfState, 4, VidConfState_InConference, 0, 0, 0)
+                           IsState(VidConfState, VidConfState_InP2PCommunication, VidConfState_InConference)
     End Sub
 
     Private Sub comboCallId2_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles comboCallId2.TextChanged
@@ -330,7 +330,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub btnAddUserClick(ByVal index As Integer, ByRef comboCall As ImageCombo, ByRef btnDialUser As PictureBox, ByRef btnAddUser As PictureBox)
-        If IsState(VidConfState, VidConfState_InConference, 0, 0, 0, 0) Then
+        If IsState(VidConfState, VidConfState_InConference) Then
 
             ' Array.IndexOf returns the first empty slot, so only the next free slot opens a dial
             ' combo. With ("a","b","","",""), button 3 opens combo 3 and buttons 1 and 2 show
@@ -416,7 +416,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub tmrChrono_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrChrono.Tick
-        If IsState(VidConfState, 4, VidConfState_InConference, 0, 0, 0) And Not IsState(VidConfState, VidConfState_TransferingFile, 0, 0, 0, 0) Then
+        If IsState(VidConfState, VidConfState_InP2PCommunication, VidConfState_InConference) And Not IsState(VidConfState, VidConfState_TransferingFile) Then
             ' Bitrates are divided by 1024 and rounded, e.g. 524288 shows as 512. The label is
             ' left alone while a file transfer is in progress.
             stpFileInfo.Text = Math.Round(AxMasterVidConf.ReceiveBitRate / 1024) & "/" & _
@@ -452,7 +452,7 @@ Partial Public Class frmMain
 
         ' Searches run only once the form is loaded, conferencing is available and state bit 4 is
         ' clear. A pending DoNotSearchUser skips exactly one tick.
-        If cfgConferenceAvailable And FormLoaded And Not IsState(VidConfState, 4, 0, 0, 0, 0) Then
+        If cfgConferenceAvailable And FormLoaded And Not IsState(VidConfState, VidConfState_InP2PCommunication) Then
             If DoNotSearchUser Then
                 DoNotSearchUser = False
             Else
@@ -495,7 +495,7 @@ Partial Public Class frmMain
     Private Sub AxVideoGrabberNET1_OnPlayerEndOfStream(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AxVideoGrabberNET1.OnPlayerEndOfStream
         ' Bit 16 is the same flag P uses for pause, so P pressed after the end of the stream takes
         ' the resume path and runs the player again.
-        SetState(VideoGrabberState, 16)
+        SetState(VideoGrabberState, VideoGrabberState_Paused)
         AxVideoGrabberNET1.StopPlayer()
         UpdateControlsState()
     End Sub
@@ -507,35 +507,35 @@ Partial Public Class frmMain
         Select Case e.physicalKey
             Case System.Windows.Forms.Keys.P
                 If AxVideoGrabberNET1.Display_FullScreen = True Then
-                    If Not IsState(VideoGrabberState, 16, 0, 0, 0, 0) Then
-                        If IsState(VideoGrabberState, 4, 0, 0, 0, 0) Then
+                    If Not IsState(VideoGrabberState, VideoGrabberState_Paused) Then
+                        If IsState(VideoGrabberState, VideoGrabberState_ShowVideo) Then
                             AxVideoGrabberNET1.PausePlayer()
                         End If
-                        If IsState(VideoGrabberState, 1, 0, 0, 0, 0) Then
+                        If IsState(VideoGrabberState, VideoGrabberState_ShowCamera) Then
                             AxVideoGrabberNET1.PausePreview()
                         End If
-                        If IsState(VideoGrabberState, 8, 0, 0, 0, 0) Then
+                        If IsState(VideoGrabberState, VideoGrabberState_RecordVideo) Then
                             AxVideoGrabberNET1.PauseRecording()
                         End If
-                        SetState(VideoGrabberState, 16)
+                        SetState(VideoGrabberState, VideoGrabberState_Paused)
                     Else
-                        If IsState(VideoGrabberState, 4, 0, 0, 0, 0) Then
+                        If IsState(VideoGrabberState, VideoGrabberState_ShowVideo) Then
                             AxVideoGrabberNET1.RunPlayer()
                         End If
-                        If IsState(VideoGrabberState, 1, 0, 0, 0, 0) Then
+                        If IsState(VideoGrabberState, VideoGrabberState_ShowCamera) Then
                             AxVideoGrabberNET1.ResumePreview()
                         End If
-                        If IsState(VideoGrabberState, 8, 0, 0, 0, 0) Then
+                        If IsState(VideoGrabberState, VideoGrabberState_RecordVideo) Then
                             AxVideoGrabberNET1.ResumeRecording()
                         End If
-                        UnSetState(VideoGrabberState, 16)
+                        UnSetState(VideoGrabberState, VideoGrabberState_Paused)
                     End If
                 End If
             Case System.Windows.Forms.Keys.D
                 Call btnFreeHandDraw_Click(Nothing, Nothing)
 
             Case System.Windows.Forms.Keys.Space
-                If IsState(VideoGrabberState, 1, 4, 0, 0, 0) Then
+                If IsState(VideoGrabberState, VideoGrabberState_ShowCamera, VideoGrabberState_ShowVideo) Then
                     btnRecordPhoto_Click(Nothing, Nothing)
                 End If
 
@@ -545,7 +545,7 @@ Partial Public Class frmMain
                 Dim strHelp As String
 
                 strHelp = "Esc : Exit fullscreen" & vbCrLf & vbCrLf
-                If IsState(VideoGrabberState, 1, 0, 0, 0, 0) Then
+                If IsState(VideoGrabberState, VideoGrabberState_ShowCamera) Then
                     strHelp = strHelp & "Space/Right-Click : Photo" & vbCrLf
                 End If
                 strHelp = strHelp & "P : Play/Pause video" & vbCrLf & "D : Start/Erase Frehand drawing over Video" & vbCrLf

@@ -21,7 +21,7 @@ Partial Public Class frmMain
 		End If
 		' The duration is appended to the status text once per opened file, guarded by
 		' VideoDurationInitialized.
-		If Not (VideoDurationInitialized) And IsState(VideoGrabberState, 4) Then
+		If Not (VideoDurationInitialized) And IsState(VideoGrabberState, VideoGrabberState_ShowVideo) Then
 			Dim remaining, minutes
 			' Whole seconds are split into minutes and seconds. For example, 4500 frames at 25 fps
 			' gives 180 s, shown as " (03:00)".
@@ -115,7 +115,7 @@ Partial Public Class frmMain
 	End Sub
 	
 	Private Sub AxVideoGrabberNET1_OnMouseUp(ByVal sender As System.Object, ByVal e As Axvidgrab_NET.IVideoGrabberNETEvents_OnMouseUpEvent) Handles AxVideoGrabberNET1.OnMouseUp
-		If IsState(VideoGrabberState, 1, 4) And (e.button = 1) Then
+		If IsState(VideoGrabberState, VideoGrabberState_ShowCamera, VideoGrabberState_ShowVideo) And (e.button = 1) Then
 			btnRecordPhoto_Click(Nothing, Nothing)
 		End If
 		
@@ -211,15 +211,15 @@ Partial Public Class frmMain
 	Private Sub AxMasterVidConf_IncomingCall(ByVal sender As System.Object, ByVal e As AxVidConfWrapLib._IVidConfWrap3Events_IncomingCallEvent) Handles AxMasterVidConf.IncomingCall
 		Dim j As Integer
 		' A second call is rejected while a call or conference is already active.
-		If IsState(VidConfState, 4, VidConfState_InConference) Then
+		If IsState(VidConfState, VidConfState_InP2PCommunication, VidConfState_InConference) Then
 			AxMasterVidConf.Reject("Already in Call")
 		Else
 			If e.subject <> "" Then
 				' The state is rebuilt from zero, so flags from a previous session never carry
 				' over.
 				VidConfState = 0
-                SetState(VidConfState, 1)
-                SetState(VidConfState, 2)
+                SetState(VidConfState, VidConfState_LoggedOn)
+                SetState(VidConfState, VidConfState_ActiveAV)
                 SetState(VidConfState, VidConfState_InConference)
 				
 				' Trimming the trailing line feed stops Split from producing an empty last name.
@@ -260,9 +260,9 @@ Partial Public Class frmMain
 				' An empty subject means a plain two-party call, marked with flag 4 instead of the
 				' conference flag.
 				VidConfState = 0
-                SetState(VidConfState, 1)
-                SetState(VidConfState, 2)
-                SetState(VidConfState, 4)
+                SetState(VidConfState, VidConfState_LoggedOn)
+                SetState(VidConfState, VidConfState_ActiveAV)
+                SetState(VidConfState, VidConfState_InP2PCommunication)
 			End If
 		End If
 	End Sub
@@ -291,7 +291,7 @@ Partial Public Class frmMain
 	End Sub
 	
 	Private Sub AxMasterVidConf_LoggedOn(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AxMasterVidConf.LoggedOn
-		VidConfState = 1
+		VidConfState = VidConfState_LoggedOn
 		
 		Call AddLog("[VIDCONF] Connexion réussie au serveur " & cfgCommunicationServer & " avec le compte " & AxMasterVidConf.LocalDisplayName)
 		' The account type is decided only when a colon sits at index 3. Otherwise cfgIsTechliner
@@ -344,7 +344,7 @@ Partial Public Class frmMain
 		
 		AxMasterVidConf.ActivateAV()
          
-		SetState(VidConfState, 2)
+		SetState(VidConfState, VidConfState_ActiveAV)
 		
 		btnUseCamera.Text = RMStrings.GetString("btnShowPreview_Hide")
 		
@@ -367,13 +367,13 @@ Partial Public Class frmMain
 		' Without the conference flag, this call is two-party. In a conference, the remote id
 		' becomes the conference name.
 		If Not (IsState(VidConfState, VidConfState_InConference)) Then
-			SetState(VidConfState, 4)
+			SetState(VidConfState, VidConfState_InP2PCommunication)
 		Else
 			ConferenceName = AxMasterVidConf.RemoteUserId
 		End If
 		
 		' The grabber preview stops so the conference control can open the camera.
-		If IsState(VideoGrabberState, 1) Then
+		If IsState(VideoGrabberState, VideoGrabberState_ShowCamera) Then
 			AxVideoGrabberNET1.StopPreview()
 		End If
 		

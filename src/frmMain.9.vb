@@ -18,7 +18,7 @@ Partial Public Class frmMain
         Else
             UnSetState(VidConfState, VidConfState_InConference)
             RefreshConferenceParticipantList()
-            UnSetState(VidConfState, 4)
+            UnSetState(VidConfState, VidConfState_InP2PCommunication)
         End If
         ' The remote camera flag is cleared so it must be announced again on the next data
         ' channel.
@@ -216,7 +216,7 @@ Partial Public Class frmMain
 
                 ' When state bit 1 is already set, no new logon is started and only the connecting
                 ' picture is hidden.
-                If Not IsState(VidConfState, 1) Then
+                If Not IsState(VidConfState, VidConfState_LoggedOn) Then
                     ' Si login by certificate
                     If cfgLogonByCertificate = 0 Then
 
@@ -248,7 +248,7 @@ Partial Public Class frmMain
 
                             ' Assigning 8 replaces every state bit at once rather than adding one
                             ' with SetState.
-                            VidConfState = 8
+                            VidConfState = VidConfState_LoggingIn
                             AxMasterVidConf.HttpsProxyMode = vcwHttpsProxyModeEnum.vcwHttpsProxyMode_IP
                             AxMasterVidConf.HttpsProxyUseDefaultCredentials = False
                             If InStr(cfgProxyIPN, "\") Then
@@ -639,7 +639,7 @@ Partial Public Class frmMain
         End If
 
         ' In this state the newest member to join becomes the shown participant.
-        If IsState(VidConfState, 4) Then
+        If IsState(VidConfState, VidConfState_InP2PCommunication) Then
             ' affichage par defaut en mode Assistance du premier participant à se connecter
             CurrentlyShowedParticipant = e.userId
 
@@ -712,7 +712,7 @@ Partial Public Class frmMain
 
         ' The conference device name is checked only while state bit 2 is set. Without a device,
         ' camIndex stays -1 and camName stays "".
-        If IsState(VidConfState, 2) Then
+        If IsState(VidConfState, VidConfState_ActiveAV) Then
             AxMasterVidConf.GetDeviceIndex(3, camIndex)
             If camIndex > -1 Then
                 camName = AxMasterVidConf.GetDeviceName(3, camIndex)

@@ -30,11 +30,11 @@ Public Class frmOptimization
 
     Private Sub Optimization()
         ' When this state test matches, nothing is stopped or hidden.
-        If Not IsState(frmMain.DefInstance.VidConfState, 4, 0, 0, 0, 0) Then
+        If Not IsState(frmMain.DefInstance.VidConfState, frmMain.VidConfState_InP2PCommunication) Then
             frmMain.DefInstance.AxVideoGrabberNET1.StopPreview()
-            UnSetState(frmMain.DefInstance.VideoGrabberState, 1)
+            UnSetState(frmMain.DefInstance.VideoGrabberState, frmMain.VideoGrabberState_ShowCamera)
             frmMain.DefInstance.AxMasterVidConf.Visible = False
-            UnSetState(frmMain.DefInstance.VidConfState, 2)
+            UnSetState(frmMain.DefInstance.VidConfState, frmMain.VidConfState_ActiveAV)
 
             frmMain.DefInstance.UpdateControlsState()
             ' Shows the updated control state before OptimizePerformance blocks.
