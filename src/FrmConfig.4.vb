@@ -243,7 +243,7 @@ Partial Public Class frmConfig
     End Sub
 
     Private Sub btnDeviceDialog_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnDeviceDialog.Click
-        frmMain.DefInstance.AxVideoGrabberNET1.ShowDialog(CType(0, vidgrab_NET.TxDialog))
+        frmMain.DefInstance.AxVideoGrabberNET1.ShowDialog(vidgrab_NET.TxDialog.dlgVideoDevice)
     End Sub
 
     ''' <summary>

@@ -733,7 +733,7 @@ Module VBTools
 #End Region
 
     Public Sub VidConfSendData(ByVal DataChannelID As String, ByVal StMsg As String)
-        ' Nothing is sent while bit 512 of VidConfState is set.
+        ' Nothing is sent while VidConfState_InConference is set.
         If Not IsState(frmMain.DefInstance.VidConfState, frmMain.VidConfState_InConference) Then
             frmMain.DefInstance.AxMasterVidConf.SendData(DataChannelID, StMsg)
         End If

@@ -263,7 +263,7 @@ Partial Public Class frmConfig
         '
         'tabConfig
         '
-        Me.tabConfig.Appearance = CType(4, Dotnetrix.Controls.TabAppearanceEX)
+        Me.tabConfig.Appearance = Dotnetrix.Controls.TabAppearanceEX.Flat
         Me.tabConfig.AutoLoadTabPages = True
         Me.tabConfig.BackColor = System.Drawing.Color.White
         Me.tabConfig.Controls.Add(Me.tabBasicConfig)

@@ -5,8 +5,8 @@ Imports VideoAssistance.VBTools
 Imports VideoAssistance.frmMain
 
 ''' <summary>
-''' Toolbar shown while the desktop is shared. Bit 16 of DefInstance.VidConfState is set exactly
-''' while outgoing camera video is muted.
+''' Toolbar shown while the desktop is shared. VidConfState_PauseVideo is set in
+''' DefInstance.VidConfState exactly while outgoing camera video is muted.
 ''' </summary>
 Public Class frmDesktopSharing
 
@@ -115,7 +115,8 @@ Public Class frmDesktopSharing
         DefInstance.TopMost = False ' to enable hiding mouse cursor in the Video window by cloaking
         DefInstance.Show()
 
-        ' Unmuting and clearing bit 16 together keeps the toggle consistent for the next session.
+        ' Unmuting and clearing VidConfState_PauseVideo together keeps the toggle consistent for
+        ' the next session.
         UnSetState(DefInstance.VidConfState, VidConfState_PauseVideo)
         CType(btnSendVideo, Control).Text = DefInstance.RMStrings.GetString("btnDsStopVideo")
         DefInstance.AxMasterVidConf.MuteOutgoingVideo = False
@@ -124,8 +125,8 @@ Public Class frmDesktopSharing
 
     Private Sub btnSendVideo_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnSendVideo.Click
 
-        ' Flips the mute, the caption and bit 16 together. The caption names the action the next
-        ' click will take.
+        ' Flips the mute, the caption and VidConfState_PauseVideo together. The caption names the
+        ' action the next click will take.
         If IsState(DefInstance.VidConfState, VidConfState_PauseVideo) Then
             DefInstance.AxMasterVidConf.MuteOutgoingVideo = False
             CType(btnSendVideo, Control).Text = DefInstance.RMStrings.GetString("btnDsStopVideo")

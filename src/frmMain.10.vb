@@ -298,9 +298,8 @@ Partial Public Class frmMain
                 btnFocusRemote.Visible = False
             End If
         Else
-            ' Here the local VisioClip is driven directly. AutoFocusEnabled takes the COM booleans
-            ' 0 and -1, and the autofocus timer runs only while autofocus is on. The technician
-            ' branch above changes only the controls.
+            ' Here the local VisioClip is driven directly, and the autofocus timer runs only while
+            ' autofocus is on. The technician branch above changes only the controls.
             If IsVisioClipProxyOpen() Then
                 tbrFocusRemote.Enabled = True
                 tbrFocusRemote.Visible = True
@@ -311,7 +310,7 @@ Partial Public Class frmMain
                     btnFocusRemote.Text = "MF"
                     tbrFocusRemote.TrackLineHeight = 3
                     tbrFocusRemote.TrackerColor = System.Drawing.Color.Goldenrod
-                    nvsi.AutoFocusEnabled = 0
+                    nvsi.AutoFocusEnabled = False
                     tmrAutoFocus.Enabled = False
                 Else
                     btnFocusRemote.Text = "AF"
@@ -320,7 +319,7 @@ Partial Public Class frmMain
                     tbrFocusRemote.Enabled = False
                     tbrFocusRemote.TrackLineHeight = 1
                     tbrFocusRemote.TrackerColor = System.Drawing.Color.Gray
-                    nvsi.AutoFocusEnabled = -1
+                    nvsi.AutoFocusEnabled = True
                     tmrAutoFocus.Enabled = True
                 End If
             Else

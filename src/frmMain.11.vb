@@ -274,7 +274,7 @@ Partial Public Class frmMain
         Me.Left = (System.Windows.Forms.Screen.PrimaryScreen.Bounds.Width - Me.Width) / 2
 
         TabMode.Width = Me.Width + 16
-        TabMode.Height = Me.Height + VidConfState_DialingOut
+        TabMode.Height = Me.Height + 64
 
         picBackGround.Width = TabMode.Width
         picBackGround.Height = TabMode.Height

@@ -123,7 +123,7 @@ Partial Public Class frmMain
         End If
 
         cfgRotate = 0
-        AxVideoGrabberNET1.VideoProcessing_Rotation = 0
+        AxVideoGrabberNET1.VideoProcessing_Rotation = TxVideoRotation.vrNone
         ' The state stays 0 when no existing file is selected, and UpdateControlsState then sees
         ' no media.
         VideoGrabberState = 0
@@ -361,7 +361,7 @@ Partial Public Class frmMain
 
             ' Hide the Connecting... picture added to patch the unfunctional
             ' Techliner
-            If IsState(VideoGrabberState, VideoGrabberState_ShowCamera) And AxVideoGrabberNET1.CurrentState <> 1 And isCameraPresent() Then
+            If IsState(VideoGrabberState, VideoGrabberState_ShowCamera) And AxVideoGrabberNET1.CurrentState <> TxCurrentState.CameraState_EXCLUSIF And isCameraPresent() Then
                 AxVideoGrabberNET1.StartPreview()
                 UpdateControlsTabModeLocal()
             End If

@@ -63,7 +63,7 @@ Partial Public Class frmMain
     Private Sub RefreshBtnBrightnessRemote()
         If IsVisioClipProxyOpen() = True Or cfgRemoteVisioClipCameraDevicePlugged = True Then
             'Light bulb
-            If Me.tbrBrigthnessRemote.Value > 32 Then
+            If Me.tbrBrigthnessRemote.Value > VisioClipMinLightThreshold Then
                 Me.btnBrightnessRemote.Image = Image.FromStream(APP.GetResource("btn_ampoule_on.png"))
                 Me.tbrBrigthnessRemote.TrackerColor = Color.Gold
             Else
@@ -78,7 +78,7 @@ Partial Public Class frmMain
 
     Private Sub RefreshBtnBrightness()
         'Light bulb
-        If Me.tbrBrightness.Value > 32 Then
+        If Me.tbrBrightness.Value > VisioClipMinLightThreshold Then
             Me.btnBrightness.Image = Image.FromStream(APP.GetResource("btn_ampoule_on.png"))
             Me.tbrBrightness.TrackerColor = Color.Gold
         Else
@@ -91,7 +91,7 @@ Partial Public Class frmMain
             If IsVisioClipProxyOpen() = True Then
                 'VisioClip
                 If cfgAutoFocus = True Then
-                    nvsi.AutoFocusEnabled = 0
+                    nvsi.AutoFocusEnabled = False
                     System.Windows.Forms.Application.DoEvents()
                 End If
                 ' The slider position is scaled to a whole percentage of its range and multiplied
@@ -106,7 +106,7 @@ Partial Public Class frmMain
                 End If
                 SetVisioClipCameraLightIntensity(ViscioClipVal)
                 If cfgAutoFocus = True Then
-                    nvsi.AutoFocusEnabled = -1
+                    nvsi.AutoFocusEnabled = True
                     System.Windows.Forms.Application.DoEvents()
                 End If
             Else

@@ -876,7 +876,7 @@ End Sub
 
 Private Sub btnFullScreen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnFullScreen.Click
 
-    If AxVideoGrabberNET1.CurrentState <> 0 Then
+    If AxVideoGrabberNET1.CurrentState <> vidgrab_NET.TxCurrentState.vsCS_Stop Then
         ' Full screen is switched on only when the grabber state is non-zero.
         AxVideoGrabberNET1.Display_FullScreen = True
         Dim strlog As String = "[VIDGRAB] FullScreen Mode"

@@ -447,7 +447,7 @@ Partial Public Class frmMain
         If IsVisioClipProxyOpen() And IsState(VideoGrabberState, VideoGrabberState_ShowCamera) Then
 
             'Si l'image est presque noire.
-            If tbrBrightness.Value <= 32 Then
+            If tbrBrightness.Value <= VisioClipMinLightThreshold Then
                 'Mettre l'image très lumineuse
                 cfgVisioClipCameraBrightness = 65535
                 tbrBrightness.Value = tbrBrightness.Maximum
@@ -482,7 +482,7 @@ Partial Public Class frmMain
 
                 ' The threshold matches the local button: above 32 goes to the minimum, 32 or
                 ' below goes to the maximum.
-                If tbrBrigthnessRemote.Value > 32 Then
+                If tbrBrigthnessRemote.Value > VisioClipMinLightThreshold Then
                     tbrBrigthnessRemote.Value = tbrBrigthnessRemote.Minimum
                 Else
                     tbrBrigthnessRemote.Value = tbrBrigthnessRemote.Maximum
@@ -502,7 +502,7 @@ Partial Public Class frmMain
             'Si VisioClip est connecté .
             If IsVisioClipProxyOpen() Then
 
-                If tbrBrigthnessRemote.Value > 32 Then
+                If tbrBrigthnessRemote.Value > VisioClipMinLightThreshold Then
                     tbrBrigthnessRemote.Value = tbrBrigthnessRemote.Minimum
                 Else
                     tbrBrigthnessRemote.Value = tbrBrigthnessRemote.Maximum

@@ -464,7 +464,7 @@ Partial Public Class frmMain
                 comboCurrent.Items.Clear()
                 comboCurrent.Text = comboCurrentText
 
-                mouse_event(1, 100, 100, 0, 0)
+                mouse_event(MOUSEEVENTF_MOVE, 100, 100, 0, 0)
                 ' Pending messages are processed here; the timer was already disabled at the top
                 ' of the tick, so this cannot re-enter the tick.
                 Application.DoEvents()
@@ -550,7 +550,7 @@ Partial Public Class frmMain
                 End If
                 strHelp = strHelp & "P : Play/Pause video" & vbCrLf & "D : Start/Erase Frehand drawing over Video" & vbCrLf
 
-                MsgBox(strHelp, VidConfState_DialingOut, "Fullscreen Mode Help")
+                MsgBox(strHelp, MsgBoxStyle.Information, "Fullscreen Mode Help")
         End Select
     End Sub
 

@@ -36,7 +36,7 @@ Partial Public Class frmMain
 	Private Sub AxVideoGrabberNET1_OnDeviceArrivalOrRemoval(ByVal sender As System.Object, ByVal e As Axvidgrab_NET.IVideoGrabberNETEvents_OnDeviceArrivalOrRemovalEvent) Handles AxVideoGrabberNET1.OnDeviceArrivalOrRemoval
 		' Style 48 is the exclamation icon. After a device change the app relaunches itself
 		' through restart.vbs and closes this instance.
-		MsgBox(frmMain.DefInstance.RMStrings.GetString("msgStNeedApplicationRestart"), 48, "Audio/Video device changed")
+		MsgBox(frmMain.DefInstance.RMStrings.GetString("msgStNeedApplicationRestart"), MsgBoxStyle.Exclamation, "Audio/Video device changed")
 		' The executable path is wrapped in quotes so a path containing spaces reaches the script
 		' as one argument.
 		Diagnostics.Process.Start(Application.StartupPath & "\restart.vbs", Chr(34) & Application.ExecutablePath & Chr(34))
@@ -62,7 +62,7 @@ Partial Public Class frmMain
 		' pixel, so a bare click still shows a dot. Points with 1 draw a line from the previous
 		' point.
 		If iFreeHandMouseDrawing > 0 Then
-			iPen = VBTools.CreatePen(0, 3, System.Drawing.ColorTranslator.ToOle(System.Drawing.Color.Red))
+			iPen = VBTools.CreatePen(VBTools.PS_SOLID, 3, System.Drawing.ColorTranslator.ToOle(System.Drawing.Color.Red))
 			iOldPen = VBTools.SelectObject(e.dc, iPen)
 			Do While iDrawing < iFreeHandMouseDrawing
                 If FreeHandMouseDrawing(iDrawing).Right_Renamed = 0 Then
@@ -448,24 +448,23 @@ Partial Public Class frmMain
 		Select Case e.errorCode
 			' Error code 1 is a logon elsewhere with the same id.
 			Case 1
-				MsgBox(RMStrings.GetString("msgStConnexionFailed_NetworkDisconnection") & vbCrLf & cfgIPN, 48, RMStrings.GetString("msgStConnexionFailed_Title"))
+				MsgBox(RMStrings.GetString("msgStConnexionFailed_NetworkDisconnection") & vbCrLf & cfgIPN, MsgBoxStyle.Exclamation, RMStrings.GetString("msgStConnexionFailed_Title"))
 				Call AddLog("[VIDCONF] Connexion au serveur perdue car logon avec meme identifiant")
 			Case 11
-				MsgBox(RMStrings.GetString("msgStConnexionFailed_WrongUserID") & vbCrLf & cfgIPN, 48, RMStrings.GetString("msgStConnexionFailed_Title"))
+				MsgBox(RMStrings.GetString("msgStConnexionFailed_WrongUserID") & vbCrLf & cfgIPN, MsgBoxStyle.Exclamation, RMStrings.GetString("msgStConnexionFailed_Title"))
 				Call btnConfig_Click("cfgIPN", Nothing)
 			Case 12
-				MsgBox(RMStrings.GetString("msgStConnexionFailed_WrongPassword") & vbCrLf & cfgIPN, 48, RMStrings.GetString("msgStConnexionFailed_Title"))
+				MsgBox(RMStrings.GetString("msgStConnexionFailed_WrongPassword") & vbCrLf & cfgIPN, MsgBoxStyle.Exclamation, RMStrings.GetString("msgStConnexionFailed_Title"))
 				Call btnConfig_Click("cfgPassword", Nothing)
 			Case 8
-				' Style 4144 is a system-modal exclamation box.
-				MsgBox(RMStrings.GetString("msgStConnexionFailed_NetworkProblem"), 4144, RMStrings.GetString("msgStConnexionFailed_Title"))
+				MsgBox(RMStrings.GetString("msgStConnexionFailed_NetworkProblem"), MsgBoxStyle.SystemModal Or MsgBoxStyle.Exclamation, RMStrings.GetString("msgStConnexionFailed_Title"))
 				Call AddLog("[VIDCONF] Connexion au serveur impossible pour raison technique.")
 				AxMasterVidConf.Logoff()
 			Case 27
-				MsgBox(RMStrings.GetString("msgStConnexionFailed_AlreadyLoggedIn"), 4144, RMStrings.GetString("msgStConnexionFailed_Title"))
+				MsgBox(RMStrings.GetString("msgStConnexionFailed_AlreadyLoggedIn"), MsgBoxStyle.SystemModal Or MsgBoxStyle.Exclamation, RMStrings.GetString("msgStConnexionFailed_Title"))
 				Call AddLog("[VIDCONF] Connexion fantome. Réssayer plus tard.")
 			Case Else
-				MsgBox(e.errorCode, 48, RMStrings.GetString("msgStConnexionFailed_Title"))
+				MsgBox(e.errorCode, MsgBoxStyle.Exclamation, RMStrings.GetString("msgStConnexionFailed_Title"))
 		End Select
 	End Sub
 	

@@ -38,9 +38,7 @@ Partial Public Class frmMain
         If Not ConfigForm Is Nothing Then ConfigForm.InitStats()
         If Not dsForm Is Nothing Then dsForm.Hide()
         btnShareDesktop.Enabled = True
-        ' A WindowState of 0 is FormWindowState.Normal, which restores a minimized or maximized
-        ' form.
-        Me.WindowState = 0
+        Me.WindowState = FormWindowState.Normal
         AxMasterVidConf.AutoAccept = True
         tmrChrono.Enabled = False
 
@@ -162,7 +160,7 @@ Partial Public Class frmMain
                     psIF.HideWindow()
                     Me.TopMost = True
                     Me.TopMost = False
-                    Me.WindowState = 0
+                    Me.WindowState = FormWindowState.Normal
                 End If
 
             End If

@@ -42,7 +42,7 @@ Public Class frmOptimization
             frmMain.DefInstance.AxMasterVidConf.ActivateAV()
             Dim OptimizationResult As VidConfWrapLib.vcwReturnCodeEnum
             OptimizationResult = frmMain.DefInstance.AxMasterVidConf.OptimizePerformance(-2)
-            If Not OptimizationResult = 0 Then ' vcErrNone = 0 the objects didn't successfully start their capture work
+            If Not OptimizationResult = VidConfWrapLib.vcwReturnCodeEnum.vcErrNone Then ' the objects didn't successfully start their capture work
                 MsgBox("Impossible to start Video Optimization. You don't have sufficient privileges on this PC")
                 Me.Close()
                 ' Close does not leave this method, so DeactivateAV and restoring the view still
