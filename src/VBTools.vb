@@ -137,7 +137,7 @@ Module VBTools
     End Function
 
     Public Function SimpleCrypt(ByVal Text As String) As String
-        Dim Crypt, ind As Integer, Tempasc As String
+        Dim ind As Integer, Tempasc As String
 
         For ind = 1 To Len(Text)
 
@@ -413,7 +413,7 @@ Module VBTools
     ''' if any of its bits is already set.
     ''' </summary>
     Public Function SetState(ByRef StateVar As Integer, ByVal StateToSet As Integer)
-        If Not IsState(StateVar, StateToSet, 0, 0, 0, 0) Then
+        If Not IsState(StateVar, StateToSet) Then
             StateVar = StateVar + StateToSet
         End If
     End Function
@@ -509,13 +509,11 @@ Module VBTools
     Public Function KeyboardCallback(ByVal Code As Integer, ByVal wParam As Integer, ByRef lParam As KBDLLHOOKSTRUCT) As Integer
         Dim CurrentDate As DateTime
         Dim CameraPicPath As String, Result As Integer
-        Dim fr As Boolean
         Const PRINTSCREEN As Integer = &H2C
         If Code = HC_ACTION Then
             If lParam.vkCode = PRINTSCREEN AndAlso (lParam.flags And LLKHF_UP) <> 0 Then
 
-                fr = frmMain.DefInstance.ShowEnterVehiculeID
-                If Not fr Then
+                If Not frmMain.DefInstance.ShowEnterVehiculeID Then
                     ' The hook is removed while the vehicle-ID prompt or the save runs.
                     ' HookKeyboard installs it again afterwards and overwrites KeyboardHandle.
                     UnhookKeyboard()
@@ -666,13 +664,11 @@ Module VBTools
 
     Public Function VBWinVer() As String
         Dim OSInfo As OSVERSIONINFO
-        Dim Retvalue As Short
-
         ' 148 bytes is five 4-byte fields plus the 128-byte ANSI szCSDVersion buffer.
         ' GetVersionExA checks this size.
         OSInfo.dwOSVersionInfoSize = 148
 
-        Retvalue = GetVersionExA(OSInfo)
+        GetVersionExA(OSInfo)
 
         Select Case OSInfo.dwPlatformId
 
@@ -768,12 +764,12 @@ Module VBTools
         Private Shared PlayingBuffer As GCHandle
 
         Shared Sub PlayWaveResource(ByVal WaveResourceName As String, Optional ByVal Sync As Boolean = False)
-            Dim RootName As String = System.Reflection.Assembly.GetExecutingAssembly.GetName.Name.ToString
+            Dim RootName As String = System.Reflection.Assembly.GetExecutingAssembly.GetName.Name
             Dim WavStream As IO.Stream = System.Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream(RootName & "." & WaveResourceName)
 
             If WavStream Is Nothing Then Exit Sub
 
-            Dim Buffer((WavStream.Length - 1) + 1) As Byte
+            Dim Buffer(WavStream.Length) As Byte
 
             WavStream.Read(Buffer, 0, WavStream.Length)
             WavStream.Close()

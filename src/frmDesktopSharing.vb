@@ -36,7 +36,6 @@ Public Class frmDesktopSharing
 
     Private Sub btnStartDesktopSharing_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnStartDesktopSharing.Click
         Dim MyLog As String
-        Dim retCode As VidConfWrapLib.vcwReturnCodeEnum
         Dim result As Boolean
         Dim i As Integer
 
@@ -46,7 +45,7 @@ Public Class frmDesktopSharing
             Exit Sub
         End If
 
-        retCode = CType(DefInstance.appSharingIF, VidConfWrapLib.IApplicationSharing).GetSharableObjects(SharableObjects)
+        CType(DefInstance.appSharingIF, VidConfWrapLib.IApplicationSharing).GetSharableObjects(SharableObjects)
         ' If nothing can be shared, it returns before video is muted or the peer is told anything.
         If SharableObjects Is Nothing OrElse SharableObjects.Count <= 0 OrElse SharableObjects.Item(0) Is Nothing Then
             Exit Sub
@@ -54,7 +53,7 @@ Public Class frmDesktopSharing
 
         DefInstance.AxMasterVidConf.MuteOutgoingVideo = True
         SetState(DefInstance.VidConfState, VidConfState_PauseVideo)
-        CType(btnSendVideo, Control).Text = DefInstance.RMStrings.GetString("btnDsSendVideo")
+        btnSendVideo.Text = DefInstance.RMStrings.GetString("btnDsSendVideo")
 
         ' Iterate thru content of SharableObjects collection, find one of ObjectType 'Desktop'
         ' and share it. A call to the Share method causes opening dialog window  and 
@@ -81,9 +80,7 @@ Public Class frmDesktopSharing
 
 
     Private Sub btnStopDesktopSharing_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnStopDesktopSharing.Click
-        Dim MyLog As String
-        MyLog = "DesktopSharing : Desktop Sharing is not started yet."
-        AddLog(MyLog)
+        AddLog("DesktopSharing : Desktop Sharing is not started yet.")
 
         ' If presentation was started - stop sharing. This call closes the embedded Application Sharing
         ' viewer form first and requests the user if he agree to cease Desktop Sharing.
@@ -118,7 +115,7 @@ Public Class frmDesktopSharing
         ' Unmuting and clearing VidConfState_PauseVideo together keeps the toggle consistent for
         ' the next session.
         UnSetState(DefInstance.VidConfState, VidConfState_PauseVideo)
-        CType(btnSendVideo, Control).Text = DefInstance.RMStrings.GetString("btnDsStopVideo")
+        btnSendVideo.Text = DefInstance.RMStrings.GetString("btnDsStopVideo")
         DefInstance.AxMasterVidConf.MuteOutgoingVideo = False
 
     End Sub
@@ -129,19 +126,19 @@ Public Class frmDesktopSharing
         ' action the next click will take.
         If IsState(DefInstance.VidConfState, VidConfState_PauseVideo) Then
             DefInstance.AxMasterVidConf.MuteOutgoingVideo = False
-            CType(btnSendVideo, Control).Text = DefInstance.RMStrings.GetString("btnDsStopVideo")
+            btnSendVideo.Text = DefInstance.RMStrings.GetString("btnDsStopVideo")
             UnSetState(DefInstance.VidConfState, VidConfState_PauseVideo)
         Else
             DefInstance.AxMasterVidConf.MuteOutgoingVideo = True
-            CType(btnSendVideo, Control).Text = DefInstance.RMStrings.GetString("btnDsSendVideo")
+            btnSendVideo.Text = DefInstance.RMStrings.GetString("btnDsSendVideo")
             SetState(DefInstance.VidConfState, VidConfState_PauseVideo)
         End If
 
     End Sub
 
     Private Sub InitFormLabels()
-        CType(btnStopDesktopSharing, Control).Text = GetLocalizedString("frmDesktopSharing.btnStopDesktopSharing.Text")
-        CType(btnSendVideo, Control).Text = GetLocalizedString("frmDesktopSharing.btnSendVideo.Text")
+        btnStopDesktopSharing.Text = GetLocalizedString("frmDesktopSharing.btnStopDesktopSharing.Text")
+        btnSendVideo.Text = GetLocalizedString("frmDesktopSharing.btnSendVideo.Text")
         Me.Text = GetLocalizedString("frmDesktopSharing.Text")
     End Sub
 

@@ -59,7 +59,7 @@ Partial Public Class frmMain
                 ' Any other status is read as a packed version, high 16 bits before the dot and
                 ' low 16 bits after. For example &H10002 (65538) gives 1 and 2. Str pads
                 ' non-negative numbers with a leading space, so the text reads " 1. 2".
-                nvsi_APIVersion = Str(Int((nvsi_status / &H10000))) & "." & Str(Int(nvsi_status And &HFFFF))
+                nvsi_APIVersion = Str(Int((nvsi_status / &H10000))) & "." & Str(nvsi_status And &HFFFF)
                 cfgVisioClipCameraDevicePlugged = True
                 AddLog("[VisioClip] VisioCLip Camera detected. Driver version is : " & nvsi_APIVersion)
         End Select

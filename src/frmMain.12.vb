@@ -278,13 +278,9 @@ Partial Public Class frmMain
 
                 Arr = dirInfo.GetFiles(stListIdCar)
 
-                FoundFiles = 0
-                NbFiles = 0
-
                 ' Temporarily shows the thumbnail with big images
                 ListView1.View = View.LargeIcon
 
-                OldStatus = stpFileInfo.Text
                 stpFileInfo.Text = RMStrings.GetString("msgStShowingThumbnails")
                 ListView1.Items.Clear()
 

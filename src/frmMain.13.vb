@@ -134,7 +134,6 @@ Partial Public Class frmMain
     End Sub
    
     Private Sub StartConference()
-        Dim WinHTTPobj2 As New EasyHttp
         'go through each user in conference and add it in conference (using XML)
         'conference name is made of "conf-..."&IPN
         ConferenceName = "conf-" & DefInstance.cfgIPN
@@ -171,16 +170,13 @@ Partial Public Class frmMain
             Debug.WriteLine("--------------- RESULT Conference Start -----------")
             Debug.WriteLine(TempString)
         Else
-            Dim TmpStr As String
-            TmpStr = "[VIDSOFT] Problem Creating the multiparty conference !"
-            VBTools.AddLog(TmpStr)
+            VBTools.AddLog("[VIDSOFT] Problem Creating the multiparty conference !")
             VBTools.AddLog(TempString)
         End If
 
     End Sub
 
     Public Function IsConferenceAvailable() As Boolean
-        Dim WinHTTPobj3 As New EasyHttp
         Dim TempString As String = ""
         Dim TestQuerry As String = "<?xml version=""1.0"" encoding=""UTF-8""?><VcsEsReq><OpenServerSession><LoginServerId>testESF</LoginServerId></OpenServerSession></VcsEsReq>"
         ' Any exception from Send is swallowed and leaves the reply empty, so an unreachable
@@ -312,7 +308,6 @@ Partial Public Class frmMain
     End Function
 
     Private Sub AddUserInRunningConference(ByVal UserID As String)
-        Dim WinHTTPobj4 As New EasyHttp
         'first, send delete user (to avoid double adding)
         Dim TheQuerry As String = XMLForConferenceDelUser(UserID)
         Dim TempReult As String

@@ -25,7 +25,6 @@ Partial Public Class frmMain
     Private Sub SearchUser(ByRef combo As System.Windows.Forms.ImageCombo)
         Dim requete As String
 
-        Dim EasyHttp1 As New EasyHttp
         Dim item As New System.Windows.Forms.ImageComboItem
 
 
@@ -457,9 +456,7 @@ Partial Public Class frmMain
         ' Mise a jour des indicateurs dans la IHM Historique de la prise en main à distance
         cfgConferenceAvailable = IsConferenceAvailable()
         If Not cfgConferenceAvailable Then
-            Dim msg As String
-            msg = "No conference service available on the following server : " & vbCrLf & cfgVidsoftEscURL
-            AddLog(msg)
+            AddLog("No conference service available on the following server : " & vbCrLf & cfgVidsoftEscURL)
         End If
         UpdateControlsTabModeAssistance()
         tmrConferenceAvailable.Enabled = False

@@ -44,9 +44,6 @@ End Property
 
 Private Sub frmMain_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
 
-    Dim iVolumePlay As Integer 
-    Dim iVolumeRecord As Integer 
-    Dim sLogText as String
     Dim procs() As Process
     Dim objImage As System.Drawing.Bitmap
     
@@ -94,8 +91,7 @@ Private Sub frmMain_Load(ByVal eventSender As System.Object, ByVal eventArgs As 
     Catch exp As Exception
         ' Startup goes on without the VisioClip camera. nvsi is then not set, and later calls on
         ' it sit in Try blocks.
-        Dim strLog As String = "[VisioClip] VisioCLip camera Driver is not properly installed..."
-        VBTools.AddLog(strLog)
+        VBTools.AddLog("[VisioClip] VisioCLip camera Driver is not properly installed...")
     End Try
 
     'Renvoi vers l'onglet Local par défaut
@@ -879,8 +875,7 @@ Private Sub btnFullScreen_Click(ByVal sender As System.Object, ByVal e As System
     If AxVideoGrabberNET1.CurrentState <> vidgrab_NET.TxCurrentState.vsCS_Stop Then
         ' Full screen is switched on only when the grabber state is non-zero.
         AxVideoGrabberNET1.Display_FullScreen = True
-        Dim strlog As String = "[VIDGRAB] FullScreen Mode"
-        VBTools.AddLog(strlog)
+        VBTools.AddLog("[VIDGRAB] FullScreen Mode")
     End If
     
 End Sub

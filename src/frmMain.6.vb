@@ -240,8 +240,6 @@ Partial Public Class frmMain
     ''' </summary>
     Private Sub btnConfig_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnConfig.Click
 
-        Dim msgRet As MsgBoxResult = MsgBoxResult.Yes
-
         If ShowConfig = False Then
 
             ' While ShowConfig is False a new config form is created on each click; otherwise the
@@ -642,7 +640,6 @@ Partial Public Class frmMain
     Private Sub btnDial_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnDial.Click
 
         'Raccrocher
-        Dim retCode As Integer
         Dim HandOffID As String
 
         If IsState(VidConfState, VidConfState_InP2PCommunication, VidConfState_InConference) Then
@@ -700,7 +697,7 @@ Partial Public Class frmMain
                     Me.AxMasterVidConf.BandwidthReceive = cfgReceiveBandwidth
                     Me.AxMasterVidConf.BandwidthTransmit = cfgTransmitBandwidth
 
-                    retCode = AxMasterVidConf.Call(HandOffID, 0, "", "")
+                    AxMasterVidConf.Call(HandOffID, 0, "", "")
 
                     CurrentlyShowedParticipant = HandOffID                      'Affecte la currentlyShowedParticipant pour pouvoir ajouter un utilisateur plus tard.
 
@@ -846,7 +843,7 @@ Partial Public Class frmMain
         'Haute résolution si qualité 100%
         If tbrQuality.Value = 100 Then
             ' At 100% the receive frame limit is 640x480; at any other value it is 352x288.
-            Dim iRX As Long = AxMasterVidConf.SetMaxRxFrameSize(640, 480)
+            AxMasterVidConf.SetMaxRxFrameSize(640, 480)
             AxSlaveVidConf1.SetMaxRxFrameSize(640, 480)
             AxSlaveVidConf2.SetMaxRxFrameSize(640, 480)
             AxSlaveVidConf3.SetMaxRxFrameSize(640, 480)

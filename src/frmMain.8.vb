@@ -34,7 +34,7 @@ Partial Public Class frmMain
 	End Sub
 	
 	Private Sub AxVideoGrabberNET1_OnDeviceArrivalOrRemoval(ByVal sender As System.Object, ByVal e As Axvidgrab_NET.IVideoGrabberNETEvents_OnDeviceArrivalOrRemovalEvent) Handles AxVideoGrabberNET1.OnDeviceArrivalOrRemoval
-		' Style 48 is the exclamation icon. After a device change the app relaunches itself
+		' After a device change the app relaunches itself
 		' through restart.vbs and closes this instance.
 		MsgBox(frmMain.DefInstance.RMStrings.GetString("msgStNeedApplicationRestart"), MsgBoxStyle.Exclamation, "Audio/Video device changed")
 		' The executable path is wrapped in quotes so a path containing spaces reaches the script
@@ -137,7 +137,7 @@ Partial Public Class frmMain
 		If IsVisioClipProxyOpen() Then
             ' The version packs major in the high 16 bits and minor in the low 16. For example,
             ' 131077 gives " 2. 5", because Str prefixes a space to positive numbers.
-            nvsi_DriverVersion = Str(Int(nvsi.Version / 65536)) & "." & Str(Int(nvsi.Version And 65535))
+            nvsi_DriverVersion = Str(Int(nvsi.Version / 65536)) & "." & Str(nvsi.Version And 65535)
             nvsi.MicrophoneGain = 0
             Call AddLog("[VisioClip] Previewing VisioCLip Camera. Proxy version : " & nvsi_DriverVersion)
 			nvsi.AutoFocusEnabled = cfgAutoFocus
@@ -402,12 +402,10 @@ Partial Public Class frmMain
 		' Only the side that dialed out creates the data channel. The dialing-out flag is cleared
 		' last, so it is still set at this point.
 		If IsState(VidConfState, VidConfState_DialingOut) Then
-			Dim ErrorCode As Integer
-			ErrorCode = AxMasterVidConf.CreateDataChannel(cfgDataChannelID, 1)
+			AxMasterVidConf.CreateDataChannel(cfgDataChannelID, 1)
 		End If
 		
-		Dim ErrorCode2 As Integer
-		ErrorCode2 = AxMasterVidConf.GetDcInterface2(dcIF2)
+		AxMasterVidConf.GetDcInterface2(dcIF2)
 		
 		System.Windows.Forms.Application.DoEvents()
 		

@@ -185,7 +185,6 @@ Partial Public Class frmMain
         Dim isLoginByCertificate As Boolean
         Dim intIndex As Integer
         Dim Result As Integer
-        Dim msg As String
 
         ShowConnectingPicture()
 
@@ -356,8 +355,7 @@ Partial Public Class frmMain
                             HideConnectingPicture()
                             TabMode.SelectedTab = TabModeLocal
 
-                            msg = "[VIDCONF] WARN - SmartCard: SmartCardMgr is NULL!"
-                            AddLog(msg)
+                            AddLog("[VIDCONF] WARN - SmartCard: SmartCardMgr is NULL!")
                         End If
 
                     End If
@@ -482,7 +480,7 @@ Partial Public Class frmMain
         SetState(VidConfState, VidConfState_TransferingFile)
 
         FileTransfer_FileName = System.IO.Path.GetFileName(fullFilePath)
-        FileTransfer_FileSize = CLng(fileSize.ToString)
+        FileTransfer_FileSize = CLng(fileSize)
         FileTransfer_isIncoming = isIncomingTransfer
         FileTransfer_TransferID = fileTransferID
 
@@ -498,16 +496,11 @@ Partial Public Class frmMain
         End If
     End Sub
     Private Sub ft_FileTransferCompleted(ByVal fileTransferID As String) Handles ftIF.FileTransferCompleted
-        Dim ListItem As New ListViewItem
-
         UnSetState(VidConfState, VidConfState_TransferingFile)
         AxMasterVidConf.MuteOutgoingVideo = False
         Application.DoEvents()
 
-        Dim msg As String
-
-        msg = "[VIDCONF_FILE_TRANSFER]Transfer complete file : " & FileTransfer_FileName & " - Size=" & FileTransfer_FileSize.ToString()
-        AddLog(msg)
+        AddLog("[VIDCONF_FILE_TRANSFER]Transfer complete file : " & FileTransfer_FileName & " - Size=" & FileTransfer_FileSize.ToString())
 
         If FileTransfer_isIncoming = True Then
             ' pre-select the vehicule ID in the combo box based on the file name
@@ -527,8 +520,6 @@ Partial Public Class frmMain
                 TabMode.SelectedTab = TabModeLocal
                 ' DoEvents lets the tab switch finish before ListView1 is searched.
                 Application.DoEvents()
-
-                ListItem.Text = FileTransfer_FileName
 
                 Dim item As ListViewItem
                 For Each item In ListView1.Items
@@ -550,9 +541,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub ft_FileTransferAborted(ByVal fileTransferID As String) Handles ftIF.FileTransferAborted
-        Dim msg As String
-        msg = "[VIDCONF_FILE_TRANSFER] FileTransferAborted fileTransferID=" & fileTransferID
-        AddLog(msg)
+        AddLog("[VIDCONF_FILE_TRANSFER] FileTransferAborted fileTransferID=" & fileTransferID)
     End Sub
 
     Private Sub ft_FileTransferProgress(ByVal fileTransferID As String, ByVal transferredBytes As UInteger) Handles ftIF.FileTransferProgress
@@ -564,7 +553,7 @@ Partial Public Class frmMain
         End If
         ' For example, with 500000 of 2000000 bytes transferred, this shows 25%. Math.Round rounds
         ' halves to even, so 12.5 shows as 12%.
-        stpFileInfo.Text = strText & CStr(Math.Round((100 * CLng(transferredBytes.ToString)) / FileTransfer_FileSize)) & "%"
+        stpFileInfo.Text = strText & CStr(Math.Round((100 * CLng(transferredBytes)) / FileTransfer_FileSize)) & "%"
 
     End Sub
 
@@ -577,9 +566,7 @@ Partial Public Class frmMain
     ''' that it is ready.
     ''' </summary>
     Private Sub dc2IF_Ready() Handles dcIF2.Ready
-        Dim msg As String
-        msg = "Event: DcReady IsReady=" & dcIF2.IsReady.ToString
-        AddLog(msg)
+        AddLog("Event: DcReady IsReady=" & dcIF2.IsReady.ToString)
 
         Call StartFileTransferInterface()
         Call StartPresentAndShare()
@@ -592,7 +579,6 @@ Partial Public Class frmMain
 #Region "Add / Remove Participant"
 
     Private Sub AxMasterVidConf_MemberJoined(ByVal sender As System.Object, ByVal e As AxVidConfWrapLib._IVidConfWrap3Events_MemberJoinedEvent) Handles AxMasterVidConf.MemberJoined
-        Dim msg As String
         Dim memberName As String
 
         AxMasterVidConf.GetDisplayNameForMember(e.userId, memberName)
@@ -629,8 +615,7 @@ Partial Public Class frmMain
 
             UpdateVidconfVideoPosition()
 
-            msg = "[VIDSOFT] Member joined the conference : " & memberName & "(" & e.userId & ")" & " - # of attendees : " & AxMasterVidConf.ConferenceMemberCount
-            AddLog(msg)
+            AddLog("[VIDSOFT] Member joined the conference : " & memberName & "(" & e.userId & ")" & " - # of attendees : " & AxMasterVidConf.ConferenceMemberCount)
 
             RefreshConferenceParticipantList()
 
@@ -652,12 +637,10 @@ Partial Public Class frmMain
 
             Dim memberName As String
             Dim iCounter As Integer
-            Dim msg As String
 
             AxMasterVidConf.GetDisplayNameForMember(e.userId, memberName)
 
-            msg = "[VIDSOFT] Member left the conference : " & memberName & "(" & e.userId & ")" & " - # of attendees : " & AxMasterVidConf.ConferenceMemberCount
-            AddLog(msg)
+            AddLog("[VIDSOFT] Member left the conference : " & memberName & "(" & e.userId & ")" & " - # of attendees : " & AxMasterVidConf.ConferenceMemberCount)
 
             ' se mettre en statut deconnecté
             If Array.IndexOf(ConferenceParticipants, e.userId) > -1 Then
