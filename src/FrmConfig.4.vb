@@ -205,7 +205,7 @@ Partial Public Class frmConfig
     ''' ignores that call.
     ''' </summary>
     Private Sub comboLastDirs_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles comboLastDirs.SelectedIndexChanged
-        Dim loopC As Integer
+        Dim oldIndex As Integer
         Dim oldItem As String
         If comboLastDirs.SelectedIndex > 0 Then
             frmMain.DefInstance.CurMediaDir = comboLastDirs.SelectedItem
@@ -216,12 +216,12 @@ Partial Public Class frmConfig
             frmMain.DefInstance.CreateCarIdListFromDirectoryContent(frmMain.DefInstance.CurMediaDir)
             frmMain.DefInstance.UpdateControlsState()
 
-            loopC = comboLastDirs.SelectedIndex
+            oldIndex = comboLastDirs.SelectedIndex
 
             comboLastDirs.SelectedIndex = 0
             oldItem = CStr(comboLastDirs.Items(0))
-            comboLastDirs.Items(0) = comboLastDirs.Items(loopC)
-            comboLastDirs.Items(loopC) = oldItem
+            comboLastDirs.Items(0) = comboLastDirs.Items(oldIndex)
+            comboLastDirs.Items(oldIndex) = oldItem
 
             ' Toggling TopMost brings this window back in front of the refreshed main window
             ' without leaving it always on top.

@@ -224,10 +224,7 @@ Partial Public Class frmMain
         Dim fili As FileInfo
         Dim Arr() As FileInfo
         Dim il As ImageList = New ImageList()
-        Dim OldStatus As String
-        Dim FoundFiles As Integer
-        Dim NbFiles As Integer
-        Dim PictureFileName As String
+        Dim VideoFileName As String
 
         ' The DoEvents calls in the loops below let UI events run mid-way; this flag makes a
         ' nested call do nothing instead of rebuilding the list again.
@@ -295,11 +292,11 @@ Partial Public Class frmMain
                     If UCase(fili.Extension) = ".JPG" Or UCase(fili.Extension) = ".THB" Then
                         ' Dropping the last four characters turns "clip.wmv.thb" into "clip.wmv".
                         ' The result is only used for .THB entries.
-                        PictureFileName = fili.FullName.Remove(fili.FullName.Length - 4, 4)
+                        VideoFileName = fili.FullName.Remove(fili.FullName.Length - 4, 4)
                         ' A thumbnail whose video is gone is deleted. The Try below then fails to
                         ' open it and, since the file no longer exists, the Catch neither deletes
                         ' nor logs anything.
-                        If UCase(fili.Extension) = ".THB" And Not File.Exists(PictureFileName) Then
+                        If UCase(fili.Extension) = ".THB" And Not File.Exists(VideoFileName) Then
                             Try
                                 File.Delete(fili.FullName)
                             Catch

@@ -272,19 +272,19 @@ Partial Public Class frmMain
 		
 		Dim buffer As String = AxMasterVidConf.Version
 		Dim spaceIndexOf As Integer = buffer.IndexOf(" ")
-		' This local hides the field of the same name. The field is set only when the check
-		' passes. Version must contain a space; otherwise IndexOf returns -1 and Substring throws.
-		Dim VidconfOCXVersion As String = buffer.Substring(0, spaceIndexOf)
+		' The field VidconfOCXVersion is set only when the check passes. Version must contain a
+		' space; otherwise IndexOf returns -1 and Substring throws.
+		Dim ocxVersion As String = buffer.Substring(0, spaceIndexOf)
 		
 		' The versions are compared part by part as numbers, so 3.10 comes after 3.9.
-		Dim bIsOcxVersionOk As Boolean = New Version(VidconfOCXVersion) >= New Version(cfgMinVidConfVersion)
+		Dim bIsOcxVersionOk As Boolean = New Version(ocxVersion) >= New Version(cfgMinVidConfVersion)
 		If bIsOcxVersionOk Then
-			Call AddLog("[VIDCONF] Correct OCXVersion found: " & VidconfOCXVersion)
+			Call AddLog("[VIDCONF] Correct OCXVersion found: " & ocxVersion)
 			isVidConfVersionOK = 1
-			Me.VidconfOCXVersion = VidconfOCXVersion
+			VidconfOCXVersion = ocxVersion
 		Else
-			Call AddLog("[VIDCONF] Wrong OCXVersion found: " & VidconfOCXVersion)
-			If MsgBox("VideoAssistance requires a version greater than " & cfgMinVidConfVersion & " of the VidConference ActiveX control is not installed." & ControlChars.Cr & "" & ControlChars.Cr & "Would you like to download the proper version now ?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "OCXVersion found: " & VidconfOCXVersion) = MsgBoxResult.Yes Then
+			Call AddLog("[VIDCONF] Wrong OCXVersion found: " & ocxVersion)
+			If MsgBox("VideoAssistance requires a version greater than " & cfgMinVidConfVersion & " of the VidConference ActiveX control is not installed." & ControlChars.Cr & "" & ControlChars.Cr & "Would you like to download the proper version now ?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "OCXVersion found: " & ocxVersion) = MsgBoxResult.Yes Then
 				Process.Start("iexplore.exe", "https://vidconf-downloads.example/Bin/VidConference.3.10.0.0.exe")
 			End If
 		End If

@@ -380,10 +380,10 @@ Partial Public Class frmMain
 
         If Not smartCardMgr Is Nothing Then
 
-            Dim strPassword As String
+            Dim strSignature As String
             Try
                 ' The server challenge is signed with the certificate chosen in LogonUser.
-                strPassword = smartCardMgr.SignChallenge(certif.Context, e.challenge)
+                strSignature = smartCardMgr.SignChallenge(certif.Context, e.challenge)
             Catch ex As Exception
                 msg = "[VIDCONF] Certificate mismatch"
                 AddLog(msg)
@@ -392,7 +392,7 @@ Partial Public Class frmMain
                 TabMode.SelectedTab = TabModeLocal
             End Try
 
-            challengeResponse = AxMasterVidConf.LogonChallengeResponse(e.challenge, strPassword)
+            challengeResponse = AxMasterVidConf.LogonChallengeResponse(e.challenge, strSignature)
 
             msg = "[VIDCONF] LogonChallengeResponse: Login with signed challenge. return " & challengeResponse
             AddLog(msg)
