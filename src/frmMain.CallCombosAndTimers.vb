@@ -1,5 +1,4 @@
 Imports System.DirectoryServices.DirectorySearcher
-Imports RMStrings
 
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form

@@ -7,7 +7,7 @@ Imports System
 Imports System.Windows.Forms
 Imports System.Threading
 Imports System.Configuration
-Imports VBTools
+Imports VideoAssistance.VBTools
 
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form

@@ -2,7 +2,7 @@ Option Strict Off
 Option Explicit On
 
 Imports Microsoft.VisualBasic.Compatibility
-Imports VBTools
+Imports VideoAssistance.VBTools
 
 Partial Public Class frmMain
 	Inherits System.Windows.Forms.Form

@@ -5,7 +5,7 @@ Imports System.Drawing.Imaging
 Imports System.Runtime.InteropServices
 Imports VideoAssistance.VBTools
 Imports VideoAssistance.APP
-Imports VideoAssistance.SHAREDINTERFACELib
+Imports SHAREDINTERFACELib
 Imports vidgrab_NET
 
 #End Region
