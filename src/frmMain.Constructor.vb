@@ -117,7 +117,7 @@ Partial Public Class frmMain
         cfgVisioClipCameraBrightness = 65535
         cfgVisioClipCameraFocusLevel = 0
         ' RECT(5000) gives 5001 slots, indices 0 to 5000.
-        FreeHandMouseDrawing = New VBTools.RECT(5000) {}
+        FreeHandMouseDrawing = New VBTools.RECT(FreeHandMouseMax) {}
         FormLoaded = False
         FormClosing = False
         AvoidResize = False

@@ -88,7 +88,7 @@ Partial Public Class frmMain
 			If cfgFreeHandEnabled Then
 				' Stroke points are capped at 5000, so the array must hold at least 5000 elements.
 				' Past the cap, new points are dropped.
-				If iFreeHandMouseDrawing < 5000 Then
+				If iFreeHandMouseDrawing < FreeHandMouseMax Then
 					FreeHandMouseDrawing(iFreeHandMouseDrawing).Left_Renamed = e.x
 					FreeHandMouseDrawing(iFreeHandMouseDrawing).Top = e.y
 					FreeHandMouseDrawing(iFreeHandMouseDrawing).Right_Renamed = 0
@@ -104,7 +104,7 @@ Partial Public Class frmMain
 	Private Sub AxVideoGrabberNET1_OnMouseMove(ByVal sender As System.Object, ByVal e As Axvidgrab_NET.IVideoGrabberNETEvents_OnMouseMoveEvent) Handles AxVideoGrabberNET1.OnMouseMove
 		If e.videoWindow <> -1 Then
 			If FreeHandMouseDrawingEnabled Then
-				If iFreeHandMouseDrawing < 5000 Then
+				If iFreeHandMouseDrawing < FreeHandMouseMax Then
 					FreeHandMouseDrawing(iFreeHandMouseDrawing).Left_Renamed = e.x
 					FreeHandMouseDrawing(iFreeHandMouseDrawing).Top = e.y
 					FreeHandMouseDrawing(iFreeHandMouseDrawing).Right_Renamed = 1
