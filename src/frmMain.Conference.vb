@@ -177,6 +177,7 @@ Partial Public Class frmMain
     End Sub
 
     Public Function IsConferenceAvailable() As Boolean
+        Dim WinHTTPobj3 As New EasyHttp
         Dim TempString As String = ""
         Dim TestQuerry As String = "<?xml version=""1.0"" encoding=""UTF-8""?><VcsEsReq><OpenServerSession><LoginServerId>testESF</LoginServerId></OpenServerSession></VcsEsReq>"
         ' Any exception from Send is swallowed and leaves the reply empty, so an unreachable

@@ -456,7 +456,9 @@ Partial Public Class frmMain
         ' Mise a jour des indicateurs dans la IHM Historique de la prise en main à distance
         cfgConferenceAvailable = IsConferenceAvailable()
         If Not cfgConferenceAvailable Then
-            AddLog("No conference service available on the following server : " & vbCrLf & cfgVidsoftEscURL)
+            Dim msg As String
+            msg = "No conference service available on the following server : " & vbCrLf & cfgVidsoftEscURL
+            AddLog(msg)
         End If
         UpdateControlsTabModeAssistance()
         tmrConferenceAvailable.Enabled = False
